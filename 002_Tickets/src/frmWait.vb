@@ -1,0 +1,6 @@
+''' <summary>
+''' Please-wait box without a control box; callers must close it.
+''' </summary>
+Public Class frmWait
+
+End Class

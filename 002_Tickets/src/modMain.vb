@@ -1,0 +1,902 @@
+Imports System.Globalization
+Imports System.Data.OleDb
+Imports MySql.Data.MySqlClient
+Imports System.Net
+Imports System.IO
+Imports System.Text
+Imports System.Collections.Generic
+Imports System.ServiceProcess
+Imports System.Linq
+Imports System
+Imports System.Management
+
+Module modMain
+    Structure struc
+
+        Dim Title As String
+
+        Dim Con As OleDbConnection
+        Dim ConMySQL As MySqlConnection
+        Dim ConStrMySql As String
+        Dim DB As clsPublic.DB
+        Dim Security As clsPublic.Security
+        Dim Errors As clsPublic.Errors
+
+        Dim SmsOperat As clsPublic.SMS
+
+        Dim GL As clsPublic.General
+
+        Dim SmsUser As String
+        Dim SmsPass As String
+        Dim SmsSender As String
+
+        Dim Port As String
+        Dim ReSendOutBox As Integer
+
+        Dim ReceiveSMS As Integer
+        Dim Version As String
+        Dim EndSMS As String
+        Dim UCClasses As ucClasses
+        Dim UCInbox As ucInbox
+        Dim UCOutBox As ucOutBox
+        Dim UCSent As ucSent
+        Dim UCSettings As ucSettings
+        Dim UCAbout As ucAbout
+        Dim UCProcedures As ucProcedures
+
+
+        Dim IsReg As Boolean
+
+        Dim IntCon As Boolean
+
+        Dim Domain As String
+        Dim Key As String
+
+        Dim IsTrial As Boolean
+        Dim RemDays As Integer
+
+        Dim PortConnect As Boolean
+
+        Dim PortSupport As Boolean
+
+        Dim DBUsrName As String
+        Dim DBUsrPass As String
+
+        Dim DBName As String
+        Dim DBHost As String
+
+
+        Dim FieldChk As Boolean
+        Dim FieldNo As Integer
+
+        Dim tcktPassword As String
+        Dim tcktUserName As String
+
+
+    End Structure
+
+    Friend GD As struc
+
+
+    Sub main()
+
+        Dim newinfo As System.Globalization.DateTimeFormatInfo
+
+        Try
+1:
+            Dim ps() As Process = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+
+            If UBound(ps) Then
+
+                End
+
+            End If
+2:
+            GD.Title = "تذاكر SMS"
+3:
+            My.Application.ChangeCulture("EN-US")
+
+
+            Application.EnableVisualStyles()
+
+            GD.DB = New clsPublic.DB
+            GD.Security = New clsPublic.Security
+            GD.Errors = New clsPublic.Errors
+            GD.SmsOperat = New clsPublic.SMS
+
+            GD.GL = New clsPublic.General
+            GD.ConMySQL = New MySqlConnection
+            GD.DB = New clsPublic.DB
+5:
+            newinfo = My.Application.Culture.DateTimeFormat
+6:
+            newinfo.ShortDatePattern = "dd/MM/yyyy"
+
+
+            GD.UCClasses = New ucClasses
+            GD.UCInbox = New ucInbox
+            GD.UCOutBox = New ucOutBox
+            GD.UCSent = New ucSent
+            GD.UCSettings = New ucSettings
+            GD.UCAbout = New ucAbout
+            GD.UCProcedures = New ucProcedures
+
+
+            refDBTckt()
+
+            readSettings()
+
+            Try
+9:
+                openConMySql()
+10:
+                GD.IntCon = True
+
+            Catch ex As Exception
+                GD.IntCon = False
+                GD.Errors.ErrLogger(ex.Message, Erl, "modMain", "Sub main", Nothing)
+            End Try
+
+
+            chkIsTrial()
+
+            'check Domain
+            GD.Domain = getDomain()
+
+            If GD.IsReg Then
+
+                Shell(Application.StartupPath.ToString() & "\SupervisorTickets.exe", AppWinStyle.MinimizedFocus)
+            End If
+
+            frmMain.ShowDialog()
+
+            End
+
+        Catch ex As Exception
+
+            End
+
+        End Try
+
+    End Sub
+
+    Friend Sub chkIsTrial()
+
+        Dim n As String = GetSetting("M", "Tckt", "R", "0")
+
+        GD.RemDays = 29
+
+        If n <> "0" Then
+            n = GD.Security.DecryptPassword(n)
+        End If
+
+        GD.Key = Left(n, 4) & "-" & Mid(n, 5, 4) & "-" & Mid(n, 9, 4) & "-" & Right(n, 4)
+
+        If n = "0" Then
+            n = GetSetting("M", "Tckt", "T2", "0")
+            If n = "0" Then
+
+                Dim prompt As New frmLicense
+                If prompt.ShowDialog() = Windows.Forms.DialogResult.No Then
+
+                    Dim n2 As Date = FormatDateTime(Now, DateFormat.ShortDate)
+                    SaveSetting("M", "Tckt", "T1", GD.Security.EncryptPassword(n2))
+
+                    SaveSetting("M", "Tckt", "T2", GD.Security.EncryptPassword(n2))
+                    GD.IsTrial = True
+                    GD.IsReg = True
+
+
+                End If
+
+            Else
+
+                Dim n2 As Date = FormatDateTime(Now, DateFormat.ShortDate)
+
+                n = GD.Security.DecryptPassword(GetSetting("M", "Tckt", "T1", ""))
+
+                If n = "End" OrElse n2 < n Then
+                    SaveSetting("M", "Tckt", "T1", GD.Security.EncryptPassword("End"))
+
+                    Dim prompt As New frmLicense
+                    prompt.opTrial30.Enabled = False
+
+                    prompt.ShowDialog()
+                    GD.IsReg = False
+
+                End If
+
+                n = GD.Security.DecryptPassword(GetSetting("M", "Tckt", "T2", ""))
+
+                GD.RemDays = GD.RemDays - (DateDiff(DateInterval.Day, n, n2))
+
+                If DateDiff(DateInterval.Day, n, n2) > 29 Then
+
+                    Dim prompt As New frmLicense
+                    prompt.opTrial30.Enabled = False
+                    prompt.ShowDialog()
+                    GD.IsReg = False
+
+                Else
+
+                    SaveSetting("M", "Tckt", "T1", GD.Security.EncryptPassword(n2))
+                    GD.IsTrial = True
+                    GD.IsReg = True
+                End If
+
+
+            End If
+
+        Else
+            Dim RD As OleDbDataReader = GD.DB.ExecuteReader("Settings", "", "", True, GD.Con)
+
+            If RD.HasRows Then
+
+                If Not IsDBNull(RD("Port")) Then
+
+                    n = GetSetting("M", "Tckt", "C", 0)
+
+                    If n <> "0" Then
+                        n = GD.Security.DecryptPassword(n)
+                    End If
+
+
+                    If UCase(RD("Port")) <> UCase(n) Then
+
+                        GD.IsReg = False
+                    Else
+                        GD.IsReg = True
+                    End If
+
+                Else
+                    GD.IsReg = False
+                End If
+
+            End If
+        End If
+
+        frmMain.Text = GD.Title
+
+        If GD.IsTrial Then
+
+            frmMain.Text += " - تجريبية - باقي " + GD.RemDays.ToString + " يوم "
+
+        End If
+
+    End Sub
+
+    Friend Sub refDBTckt()
+        On Error Resume Next
+
+        If Not IsNothing(GD.Con) Then
+
+            GD.Con.Close()
+            GD.Con.Dispose()
+        End If
+8:
+
+        GD.Con = New OleDbConnection
+
+9:
+
+        GD.Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Tickets.mdb"
+
+10:
+
+        GD.Con.ConnectionString &= ";Jet OLEDB:System Database=system.mdw;"
+
+11:
+        GD.Con.Open()
+
+    End Sub
+    Friend Sub openConMySql()
+
+        GD.ConStrMySql = "DATABASE=" & GD.DBName & ";SERVER= " & GD.DBHost & ";user id=" & GD.DBUsrName
+
+
+        GD.ConStrMySql &= ";password=" & GD.DBUsrPass & ";port=3306;charset=utf8;Allow Zero Datetime=true"
+
+        GD.ConMySQL.ConnectionString = GD.ConStrMySql
+
+        GD.ConMySQL.Open()
+
+    End Sub
+    Friend Sub readSettings()
+        Dim RD As OleDbDataReader
+
+        Dim i As Integer = 1
+
+        Try
+            i = 2
+
+            RD = GD.DB.ExecuteReader("Settings", "", "", True, GD.Con)
+            i = 3
+
+            If RD.HasRows Then
+
+                i = 4
+
+                GD.SmsUser = RD("SmsUser")
+
+                i = 5
+
+                If Not IsDBNull(RD("SmsPass")) Then
+
+                    GD.SmsPass = GD.Security.DecryptPassword(RD("SmsPass"))
+
+                End If
+
+
+                i = 6
+
+                If Not IsDBNull(RD("SmsSender")) Then
+
+                    GD.SmsSender = RD("SmsSender")
+
+                End If
+                i = 7
+
+                If Not IsDBNull(RD("ReSendOutBox")) Then
+                    i = 8
+
+                    GD.ReSendOutBox = RD("ReSendOutBox")
+
+                    i = 9
+
+
+                Else
+                    i = 10
+                    GD.ReSendOutBox = 1
+                    i = 11
+
+                End If
+
+                i = 12
+                If Not IsDBNull(RD("Port")) Then
+
+                    i = 13
+                    GD.Port = RD("Port")
+                    i = 14
+                Else
+                    i = 15
+                    GD.Port = ""
+                    i = 16
+                End If
+
+                i = 17
+
+                If Not IsDBNull(RD("ReceiveSMS")) Then
+                    i = 18
+
+                    GD.ReceiveSMS = RD("ReceiveSMS")
+
+                    i = 19
+
+                Else
+                    i = 20
+
+                    GD.ReceiveSMS = 5
+                    i = 21
+
+
+                End If
+
+                If Not IsDBNull(RD("Version")) Then
+
+                    GD.Version = RD("Version")
+                End If
+
+                If Not IsDBNull(RD("EndSMS")) Then
+
+                    GD.EndSMS = RD("EndSMS")
+                End If
+
+
+                If Not IsDBNull(RD("DBUsrName")) Then
+
+                    GD.DBUsrName = RD("DBUsrName")
+
+                End If
+
+                If Not IsDBNull(RD("DBUsrPass")) Then
+
+                    GD.DBUsrPass = GD.Security.DecryptPassword(RD("DBUsrPass"))
+
+                End If
+
+                If Not IsDBNull(RD("DBName")) Then
+
+                    GD.DBName = RD("DBName")
+
+                End If
+
+                If Not IsDBNull(RD("DBHost")) Then
+
+                    GD.DBHost = RD("DBHost")
+
+                End If
+
+                GD.FieldChk = RD("FieldChk")
+                If Not IsDBNull(RD("FieldNo")) Then
+
+                    GD.FieldNo = RD("FieldNo")
+
+                End If
+
+                If Not IsDBNull(RD("TcktUserName")) Then
+
+                    GD.tcktUserName = RD("TcktUserName")
+
+                End If
+
+                If Not IsDBNull(RD("TcktPassword")) Then
+
+                    GD.tcktPassword = RD("TcktPassword")
+
+                End If
+
+                i = 49
+            Else
+                GD.tcktUserName = ""
+                GD.tcktPassword = ""
+
+                i = 50
+                GD.SmsUser = "mobile"
+                i = 51
+                GD.SmsPass = "mobile"
+                i = 52
+                GD.SmsSender = "evtelor"
+                i = 53
+
+                GD.ReSendOutBox = 1
+                i = 54
+                GD.Port = "Com1"
+                i = 55
+
+                GD.ReceiveSMS = 5
+                GD.FieldNo = 0
+                GD.FieldChk = False
+                i = 56
+
+            End If
+            i = 57
+
+            RD.Close()
+            i = 58
+
+            RD = Nothing
+
+            i = 59
+        Catch ex As Exception
+            i = 60
+            GD.Errors.ErrLogger(ex.Message, Erl, "modMain", "readSettings", Nothing)
+            i = 61
+            ErrorMsgBox(ex.Message, GD.Title)
+            i = 62
+
+
+        End Try
+
+
+    End Sub
+    Sub ErrorMsgBox(ByVal msg As String, ByVal title As String, Optional ByVal dialog As Boolean = False)
+        Dim msgBox As New frmMsgBox
+
+        msgBox.Text = title & " - خطأ"
+
+        msgBox.lblMsg.Text = msg
+        msgBox.btnOK.Focus()
+
+        If Not dialog Then
+            msgBox.Show()
+        Else
+            msgBox.tmrClose.Enabled = False
+            msgBox.ShowDialog()
+        End If
+
+    End Sub
+    Friend Sub closeSupervisorSMS()
+        On Error Resume Next
+2:
+        Dim p() As Process = Process.GetProcessesByName("SupervisorTickets")
+
+3:
+        For Each p1 As Process In p
+4:
+            p1.Kill()
+5:
+        Next
+        Dim sc5 As ServiceController = New ServiceController("SrvcTickets")
+
+        If sc5.Status = ServiceControllerStatus.Running Then
+
+            sc5.Stop()
+
+        End If
+
+    End Sub
+    Friend Function UrlEncoding(ByVal str)
+
+        Dim i As Integer = 1
+        Dim temp = ""
+
+
+        i = 2
+
+        Dim iLen As Integer
+        Dim iPos As Integer
+        Dim result As Object
+        Try
+            i = 3
+            iLen = Len(str)
+            i = 4
+
+            i = 5
+            For iPos = 1 To iLen
+                i = 6
+                temp = temp & " " & Asc(Mid(str, iPos, 1))
+                i = 7
+            Next
+
+            i = 8
+            result = temp
+
+        Catch ex As Exception
+            i = 10
+            MessageBox.Show(ex.ToString, GD.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            i = 11
+        End Try
+        UrlEncoding = result
+
+    End Function
+    Friend Function getClientMobile(ByVal phoneNumber As String) As DataTable
+
+        Dim i As Integer = 1
+
+        Try
+
+            i = 2
+            Dim rd As MySqlDataReader
+            Dim sql As String
+            i = 4
+            Dim dt As New DataTable
+
+            If GD.FieldChk Then
+                sql = "Select * from tblcustomfieldsvalues where " & _
+                      " fieldid=" & GD.FieldNo.ToString & " and (value='" & MySqlHelper.EscapeString(If(phoneNumber, "")) & "' or value='0" & MySqlHelper.EscapeString(Right(phoneNumber, 9)) & "')"
+
+                rd = GD.DB.ExecuteMySQL(sql, True, GD.ConMySQL)
+
+
+                If rd.HasRows Then
+                    i = 3
+                    sql = "Select * from tblclients where id=" & rd("relid").ToString
+
+                    i = 5
+                    dt = GD.DB.FillMySqlDT(sql)
+                    i = 6
+                    Return dt
+                Else
+                    Return Nothing
+                End If
+            Else
+                sql = "Select id,firstname from tblclients where phonenumber=" & New String(If(phoneNumber, "").Where(AddressOf Char.IsDigit).ToArray())
+                dt = GD.DB.FillMySqlDT(sql)
+                Return dt
+            End If
+
+
+        Catch ex As Exception
+            GD.IntCon = False
+            Return Nothing
+        End Try
+
+
+    End Function
+    Friend Function getClientUserID(ByVal userID As Integer) As DataTable
+
+        Dim i As Integer = 1
+
+        Try
+
+            i = 2
+            Dim sql As String
+            i = 4
+            Dim dt As New DataTable
+
+            If GD.FieldChk Then
+                sql = "Select * from tblcustomfieldsvalues,tblclients where tblcustomfieldsvalues.relid=tblclients.id" & _
+                      " and fieldid=" & GD.FieldNo.ToString & " and relid=" & userID.ToString
+            Else
+                sql = "Select * from tblclients where id=" & userID.ToString
+            End If
+
+            i = 5
+            dt = GD.DB.FillMySqlDT(sql)
+            i = 6
+
+            Return dt
+
+        Catch ex As Exception
+
+            GD.Errors.ErrLogger(ex.Message, Erl, frmMain.Name, "getClientUserID", Nothing)
+
+            ErrorMsgBox(ex.Message, GD.Title)
+
+        End Try
+    End Function
+    Friend Function getDomain()
+
+        Try
+
+            Dim sql As String
+
+            sql = "Select * from tblconfiguration where setting='SystemURL'"
+
+            Dim dt As New DataTable
+
+            dt = GD.DB.FillMySqlDT(sql)
+
+
+
+            If dt.Rows.Count > 0 Then
+
+                Dim domain As String
+                domain = convertBloB(dt.Rows(0).Item("value"))
+
+                Return domain
+
+            Else
+                Return ""
+
+            End If
+
+        Catch ex As Exception
+            GD.IntCon = False
+        End Try
+
+
+    End Function
+    Friend Function convertBloB(ByVal value)
+
+        Dim reader As MemoryStream
+        Dim readBuffer() As Byte = Nothing
+
+        readBuffer = CType(value, Byte())
+        reader = New MemoryStream(readBuffer, 0, readBuffer.Length)
+        Dim kk As String = System.Text.Encoding.Default.GetString(readBuffer).Normalize()
+        Return kk
+
+    End Function
+
+    Friend Function CheckInternetConnection() As Boolean
+
+        Dim LinkTarget As New Uri("http://www.yoursite.com/") 'Insert your own link here!!!
+
+        Dim CheckingConnection As Net.WebRequest = Net.WebRequest.Create(LinkTarget)
+
+        Try
+
+            Dim ResponseStream As Net.WebResponse = CheckingConnection.GetResponse()
+
+            ResponseStream.Close()
+            CheckingConnection = Nothing
+
+
+            Return True
+
+        Catch ex As Exception
+
+            CheckingConnection = Nothing
+
+            Return False
+
+        End Try
+
+    End Function
+    Friend Sub getCmbSmsSender(ByVal cmbSmsSender As Object, ByVal smsUser As String, ByVal smsPass As String)
+
+        Try
+
+            cmbSmsSender.Items.Clear()
+
+            If smsUser = "" Or smsPass = "" Then
+                Exit Sub
+
+
+            End If
+
+            Dim urlIn As String = "http://mobile.net.sa/sms/gw/?userName=" & smsUser.Trim & "&" & _
+                    "userPassword=" & smsPass.Trim & "&" & _
+                    "msg=.&numbers=966555555555&querysender=yes"
+
+            Dim request As HttpWebRequest
+            Dim response As HttpWebResponse = Nothing
+            Dim reader As StreamReader
+
+            ' Create the web request  
+            request = DirectCast(HttpWebRequest.Create(urlIn), HttpWebRequest)
+
+            ' Get response  
+            response = DirectCast(request.GetResponse(), HttpWebResponse)
+            ' Get the response stream into a reader  
+            reader = New StreamReader(response.GetResponseStream())
+
+            ' Read the whole contents
+            Dim str21 As String = reader.ReadToEnd()
+            If str21 = "1020" Then
+                Exit Sub
+            End If
+
+            Dim ss As String = str21
+            Dim s() As String = ss.Split("|")
+            For i As Integer = 0 To s.Length - 1
+                cmbSmsSender.Items.Add(s(i))
+            Next
+
+            If cmbSmsSender.Items.Count > 0 Then
+                cmbSmsSender.SelectedIndex = 0
+            End If
+
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+    Public Sub getMsgChrCount(ByVal msg As String, ByRef msgCount As Integer, ByRef chrCount As Integer)
+
+        Dim l As Integer = Len(msg)
+        Dim x As String
+
+        If TestForUnicode(msg) Then
+
+            Select Case True
+                Case l < 71
+                    x = 1
+                Case Else
+                    x = Int(l / 67) + IIf(l Mod 67 = 0, 0, 1)
+            End Select
+
+        Else
+
+            Select Case True
+                Case l < 161
+                    x = 1
+                Case Else
+                    x = Int(l / 134) + IIf(l Mod 134 = 0, 0, 1)
+            End Select
+        End If
+
+        If l = 0 Then
+            msgCount = "0"
+        Else
+            msgCount = x
+        End If
+
+
+        chrCount = l
+
+    End Sub
+    Private Function TestForUnicode(ByVal vStr As String) As Boolean
+
+        Dim sEnString As String
+
+        Dim phrase As String
+        Dim i As Integer
+
+        On Error GoTo L0
+
+        sEnString = "دجحخهعغفقثصضذطكمنتالبيسشظزوةىلارؤءئآلآألأإلإ"
+
+        For i = 1 To Len(vStr)
+
+            phrase = Mid(vStr, i, 1)
+
+            If InStr(sEnString, phrase) Then
+                TestForUnicode = True
+                Exit Function
+
+            End If
+
+        Next
+
+        TestForUnicode = False
+
+        On Error GoTo 0
+
+        Exit Function
+
+L0:
+
+    End Function
+    Friend Function chkRegister(cmbPorts) As Boolean
+        Dim i As Integer = 1
+
+        Try
+            i = 2
+            Dim prompt As New frmRegister
+            i = 3
+            prompt.Tag = cmbPorts.SelectedValue
+            i = 4
+            prompt.DialogResult = Windows.Forms.DialogResult.None
+            i = 5
+
+            Dim x As DialogResult
+            x = prompt.ShowDialog()
+            i = 6
+
+
+            If x = Windows.Forms.DialogResult.None Then
+                i = 7
+                cmbPorts.SelectedIndex = -1
+                i = 8
+                cmbPorts.Text = ""
+                i = 9
+
+                GD.IsReg = False
+                i = 10
+
+                Return False
+
+            ElseIf x = Windows.Forms.DialogResult.OK Then
+                i = 12
+                frmMain.tmrReg.Stop()
+                i = 13
+                frmMain.lblNotReg.Visible = False
+                i = 14
+                GD.IsReg = True
+
+                i = 15
+                prompt.Close()
+                i = 16
+
+                Return True
+            Else
+                i = 18
+                prompt.Dispose()
+                i = 19
+
+
+            End If
+
+
+        Catch ex As Exception
+            i = 20
+            GD.Errors.ErrLogger(ex.Message, Erl, "modMain", "chkRegister", Nothing)
+            i = 21
+
+
+        End Try
+
+
+
+    End Function
+    Friend Sub fillCmbPorts(ByVal cmbPorts As Object)
+
+        Dim s As String = ""
+
+        Dim searcher As ManagementObjectSearcher = New ManagementObjectSearcher("select  * from Win32_POTSModem")
+
+        For Each queryObj As ManagementObject In searcher.Get
+            If queryObj.Properties.Count <= 0 Then
+                Exit Sub
+            End If
+            For Each pd As PropertyData In queryObj.Properties
+
+                If pd.Name.ToUpper = "ATTACHEDTO" Then
+
+                    s &= pd.Value.ToString & "|" & queryObj("Name").ToString
+
+                    Exit For
+                End If
+
+            Next
+            s &= ","
+
+        Next
+
+        clsPublic.General.FillCombo(s.Remove(s.Length - 1, 1), cmbPorts)
+
+    End Sub
+End Module
