@@ -512,7 +512,7 @@ Public NotInheritable Class clsPublic
             Dim Encryptpass As String = ""
             Dim strPass As String
             step_no = 2
-            strPass = "<PASSWORD_ENCRYPTION_KEY>"
+            strPass = "P@SSW@RD@09"
             step_no = 3
             Try
 
@@ -532,7 +532,7 @@ Public NotInheritable Class clsPublic
             Dim decryptPass As String = ""
             Dim strPass As String
             step_no = 2
-            strPass = "<PASSWORD_ENCRYPTION_KEY>"
+            strPass = "P@SSW@RD@09"
             step_no = 3
             Try
 
@@ -603,8 +603,8 @@ Public NotInheritable Class clsPublic
         End Sub
 
         Public Sub ExecuteNonQuery(ByVal operation As String, _
-       ByVal tbl As String, ByVal cols As String, _
-       ByVal vals As String, ByVal colPK As String)
+       ByVal tbl As String, Optional ByVal cols As String = "", _
+       Optional ByVal vals As String = "", Optional ByVal colPK As String = "")
             Dim cols_arr As String() = cols.Split("|")
             Dim vals_arr As String() = vals.Split("|")
             Dim colPk_arr As String() = colPK.Split("|")
@@ -762,7 +762,7 @@ Public NotInheritable Class clsPublic
             Return cmd.ExecuteScalar
 
         End Function
-        Public Function ExecuteReader(ByVal tbl As String, ByVal whereCols As String, ByVal whereVals As String, ByVal readFirst As Boolean)
+        Public Function ExecuteReader(ByVal tbl As String, Optional ByVal whereCols As String = "", Optional ByVal whereVals As String = "", Optional ByVal readFirst As Boolean = False)
 
             'Parameters: tbl table name, whereCols column names and whereVals values separated by |.
 
@@ -804,7 +804,7 @@ Public NotInheritable Class clsPublic
             Catch ex As Exception
             End Try
         End Function
-        Public Function ExecuteMySQL(ByVal strSql As String, ByVal read As Boolean, ByVal con As MySql.Data.MySqlClient.MySqlConnection)
+        Public Function ExecuteMySQL(ByVal strSql As String, Optional ByVal read As Boolean = False, Optional ByVal con As MySql.Data.MySqlClient.MySqlConnection = Nothing)
             Try
                 Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(strSql, con)
 

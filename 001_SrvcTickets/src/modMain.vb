@@ -15,7 +15,7 @@ Module modMain
         Public DB As DB
         Public security As clsPublic.Security
         Public errors As Errors
-        Public smsOperat As SMS
+        Public smsOperat As clsPublic.SMS
         Public gl As General
         Public smsUser As String
         Public smsPass As String
@@ -47,7 +47,7 @@ Module modMain
 
     Friend Sub startup()
         GD.SPort = New System.IO.Ports.SerialPort
-        GD.smsOperat = New SMS
+        GD.smsOperat = New clsPublic.SMS
         GD.DB = New DB
         GD.errors = New clsPublic.Errors
         GD.security = New clsPublic.Security
@@ -798,7 +798,7 @@ Module modMain
         Try
             intLen = Len(str)
             For x = 1 To intLen
-                strResult = strResult & " " & Asc(Mid(str, x, 1))
+                strResult = strResult & " " & AscW(Mid(str, x, 1))
             Next x
             Return strResult
         Catch ex As Exception
@@ -894,7 +894,7 @@ Module modMain
                 m = hijriObject.GetMonth(Now)
                 y = hijriObject.GetYear(Now)
             Else
-                d = Day(Now)
+                d = DateAndTime.Day(Now)
                 m = Month(Now)
                 y = Year(Now)
             End If
@@ -911,7 +911,7 @@ Module modMain
                 m = hijriObject.GetMonth(Now)
                 y = hijriObject.GetYear(Now)
             Else
-                d = Day(Now.AddDays(-1))
+                d = DateAndTime.Day(Now.AddDays(-1))
                 m = Month(Now)
                 y = Year(Now)
             End If
