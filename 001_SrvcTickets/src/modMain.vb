@@ -432,12 +432,13 @@ Module modMain
             GD.errors.ErrLogger(ex.Message, Erl, "modMain", "getClientUserID", GD.SPort)
         End Try
     End Function
-    Private Function SaveOutBox(ByVal mobileNo As String, ByVal sms As String) As Integer
+    Private Function SaveOutBox(ByVal mobileNo As String, ByVal sms As String, Optional ByVal inboxID As Integer = 0) As Integer
         Dim id As Integer, fld As String, val As String
         id = GD.DB.GetMax("OutBox", "ID")
         Dim sendDate As String = Now.ToString("dd/MM/yyyy hh:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
         fld = "ID|MobileNo|Sender|Msg|MsgDate"
         val = id.ToString & "|" & mobileNo & "|" & GD.smsSender & "|" & sms & "|" & sendDate
+        If inboxID > 0 Then fld &= "|InboxID" : val &= "|" & inboxID.ToString
         GD.DB.ExecuteNonQuery("Add", "OutBox", fld, val)
     End Function
     Private Sub tmrInvoice_Tick()
@@ -500,7 +501,7 @@ Module modMain
                             If rw.Length = 0 Then
                                 txtMsg = "عفواً .. لم نتمكن من التعرف على سؤالك .. يمكنك فتح بطاقة دعم فني" + vbCrLf
                                 txtMsg &= GD.EndSMS
-                                SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg)
+                                SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                             Else
                                 txtMsg = "يوجد اجابة لسؤالك على الروابط التالية :" + vbCrLf
                                 Dim id, cat As Integer
@@ -509,7 +510,7 @@ Module modMain
                                     cat = rw(j).Item("cat")
                                     txtMsg &= GD.DBHost + "/knowledgebase.php?action=displayarticle&catid=" + cat.ToString + "&id=" + id.ToString + vbCrLf
                                 Next j
-                                SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg)
+                                SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                             End If
                             GD.DB.ExecuteNonQuery("Update", "Inbox", "AutoSMS|ID", "-1|" + dt.Rows(i).Item("ID").ToString, "ID")
                         End If
@@ -533,7 +534,7 @@ Module modMain
                                     txtMsg &= "والمبالغ المحولة لك " + BONUSTOTAL.ToString + " ريال"
                                     txtMsg &= " ورابط العمولات الخاص بك لتوزيعه على عملائك هو " + affLink.ToString + vbCrLf
                                     txtMsg &= GD.EndSMS
-                                    SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg)
+                                    SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                                     GD.DB.ExecuteNonQuery("Update", "Inbox", "AutoSMS|ID", "-1|" + dt.Rows(i).Item("ID").ToString, "ID")
                                 End If
                             End If
@@ -545,7 +546,7 @@ Module modMain
                             If dt2.Rows.Count = 0 Then
                                 txtMsg = "نأسف رقم الجوال غير صحيح" + vbCrLf
                                 txtMsg &= GD.EndSMS
-                                SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg)
+                                SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                                 GD.DB.ExecuteNonQuery("Update", "Inbox", "AutoSMS|ID", "-1|" + dt.Rows(i).Item("ID").ToString, "ID")
                             Else
                                 Dim rstError() As String
@@ -559,7 +560,7 @@ Module modMain
                                         txtMsg &= "/viewticket.php?tid=" & rstError(2).Split("=")(1).ToString
                                         txtMsg &= "&c=" & rstError(3).Split("=")(1).ToString + vbCrLf
                                         txtMsg &= GD.EndSMS
-                                        SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg)
+                                        SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                                         GD.DB.ExecuteNonQuery("Update", "Inbox", "AutoSMS|ID", "-1|" + dt.Rows(i).Item("ID").ToString, "ID")
                                     End If
                                 End If
@@ -875,7 +876,7 @@ Module modMain
                     GD.DB.ExecuteNonQuery("Delete", "OutBox", "ID", rr("ID").ToString, "ID")
                     Dim id As Integer
                     id = GD.DB.GetMax("Sent", "ID")
-                    GD.DB.ExecuteNonQuery("Add", "Sent", "ID|MobileNo|Sender|Msg|MsgDate", id.ToString + "|" + rr("MobileNo") + "|" + GD.smsSender + "|" + rr("Msg") + "|" + sendDate)
+                    GD.DB.ExecuteNonQuery("Add", "Sent", "ID|MobileNo|Sender|Msg|MsgDate|InboxID", id.ToString + "|" + rr("MobileNo") + "|" + GD.smsSender + "|" + rr("Msg") + "|" + sendDate + "|" + rr("InboxID").ToString)
                 Else
                     GD.DB.ExecuteNonQuery("Update", "OutBox", "Result|ID", sendResult(result) + "|" + rr("ID").ToString, "ID")
                 End If
