@@ -208,9 +208,9 @@ Module modMain
 
                 n = GD.Security.DecryptPassword(GetSetting("M", "Tckt", "T2", ""))
 
-                GD.RemDays = GD.RemDays - (DateDiff(DateInterval.Day, n, n2))
+                GD.RemDays = GD.RemDays - (DateDiff(DateInterval.Day, CDate(n), n2))
 
-                If DateDiff(DateInterval.Day, n, n2) > 29 Then
+                If DateDiff(DateInterval.Day, CDate(n), n2) > 29 Then
 
                     Dim prompt As New frmLicense
                     prompt.opTrial30.Enabled = False

@@ -20,7 +20,7 @@ Public Class ucProcedures
 7:              y = gr.GetYear(Now)
 8:
             Else
-9:              d = Day(Now)
+9:              d = DateAndTime.Day(Now)
 10:             m = Month(Now)
 11:             y = Year(Now)
 12:
