@@ -16,7 +16,7 @@ Namespace Global.System.ServiceProcess
 
     Public Class ServiceController
         Private ReadOnly name As String
-        Private ReadOnly folder As String = Path.GetDirectoryName(GetType(ServiceController).Assembly.Location)
+        Private ReadOnly folder As String = AppDomain.CurrentDomain.BaseDirectory
 
         Public Sub New(ByVal name As String)
             Me.name = name

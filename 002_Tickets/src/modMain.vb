@@ -204,7 +204,7 @@ Module modMain
                     prompt.ShowDialog()
                     GD.IsReg = False
 
-                End If
+                Else
 
                 n = GD.Security.DecryptPassword(GetSetting("M", "Tckt", "T2", ""))
 
@@ -222,6 +222,7 @@ Module modMain
                     SaveSetting("M", "Tckt", "T1", GD.Security.EncryptPassword(n2))
                     GD.IsTrial = True
                     GD.IsReg = True
+                End If
                 End If
 
 

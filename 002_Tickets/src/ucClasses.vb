@@ -97,7 +97,7 @@ Public Class ucClasses
                 End If
                 Call GD.DB.ExecuteNonQuery("Add", "Classes", "DeptNo|ClassName", cmbDeptNo.SelectedValue.ToString & "|" & txtClassName.Text, "")
             Case Else
-                GD.DB.ExecuteNonQuery("Update", "Classes", "ClassName|DeptNo", txtClassName.Text & "|" & cmbDeptNo.Text, "DeptNo")
+                GD.DB.ExecuteNonQuery("Update", "Classes", "ClassName|DeptNo", txtClassName.Text & "|" & cmbDeptNo.SelectedValue.ToString, "DeptNo")
         End Select
         ' The department's stored prefixes are deleted first and then re-added from the list, so
         ' the list replaces the whole set. Reversing the order would remove the new rows.

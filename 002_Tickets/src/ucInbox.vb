@@ -147,8 +147,8 @@ Public Class ucInbox
 
 5:          For i As Integer = 0 To Rows.Length - 1
 6:              GD.DB.ExecuteNonQuery("Delete", "Inbox", "ID", Rows(i).Item("ID"), "ID")
-7:              GD.DB.ExecuteNonQuery("Delete", "OutBox", "InboxID", Rows(i).Item("ID"), "ID")
-8:              GD.DB.ExecuteNonQuery("Delete", "Sent", "InboxID", Rows(i).Item("ID"), "ID")
+7:              GD.DB.ExecuteNonQuery("Delete", "OutBox", "InboxID", Rows(i).Item("ID"), "InboxID")
+8:              GD.DB.ExecuteNonQuery("Delete", "Sent", "InboxID", Rows(i).Item("ID"), "InboxID")
 9:
             Next i
 

@@ -64,8 +64,10 @@ Public Module Hosts
     ''' </summary>
     Public Sub StartService()
         If serviceStarted Then Return
-        ' Under the test host, Application.StartupPath is the host's folder: the schema goes there.
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tickets.sql"), Path.ChangeExtension(Mdb, ".sql"), True)
+        ' Under the test host, Application.StartupPath is the host's folder: the schema and reports go there.
+        For Each f In {"Tickets.sql", "rptInbox.rdlc", "rptSent.rdlc"}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, f), Path.Combine(Application.StartupPath, f), True)
+        Next
         File.Delete(Mdb)
         Using con As New SqliteConnection("Data Source=" & Mdb)
             con.Open()
