@@ -16,7 +16,7 @@ Namespace Global.System.ServiceProcess
 
     Public Class ServiceController
         Private ReadOnly name As String
-        Private ReadOnly folder As String = AppDomain.CurrentDomain.BaseDirectory
+        Private ReadOnly folder As String = Path.GetDirectoryName(New Uri(GetType(ServiceController).Assembly.CodeBase).LocalPath)
 
         Public Sub New(ByVal name As String)
             Me.name = name
