@@ -1,6 +1,7 @@
 ' Stand-in for the GSM modem (a device this machine lacks). It answers AT commands on one end of a
 ' pseudo-terminal pair made by socat, whose other end is the port the programs open. Incoming SMS
-' are PDU lines appended to a spool file (service-centre part first, as AT+CMGL prints them).
+' are PDU lines appended to the spool file after it starts (service-centre part first, as AT+CMGL
+' prints them).
 ' Usage: Modem.exe <pty> <spool> [imei]
 Imports System.IO
 Imports System.Text
@@ -22,6 +23,7 @@ Module Modem
         spoolPath = args(1)
         Dim imei As String = If(args.Length > 2, args(2), "356938035643809")
         If Not File.Exists(spoolPath) Then File.WriteAllText(spoolPath, "")
+        spoolLines = File.ReadAllLines(spoolPath).Length
         Dim input As New FileStream(args(0), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         output = New FileStream(args(0), FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
         Dim line As New StringBuilder
