@@ -77,7 +77,6 @@ Namespace SMS.Decoder
                 Dim p As Integer = pos + 1
                 Do While p < pos + udh
                     Dim el As New InfoElement
-                    el.id = Octet(pdu, p)
                     el.data = pdu.Substring((p + 2) * 2, Octet(pdu, p + 1) * 2)
                     elements.Add(el)
                     p += 2 + Octet(pdu, p + 1)
@@ -97,9 +96,8 @@ Namespace SMS.Decoder
         End Function
     End Class
 
-    ''' <summary>One element of the user-data header: its identifier and its data as hex.</summary>
+    ''' <summary>One element of the user-data header: its data as hex.</summary>
     Public Class InfoElement
-        Public id As Integer
         Public data As String
     End Class
 

@@ -14,13 +14,6 @@ Namespace Global.System.Data.OleDb
         Public Property ConnectionString As String = ""
         Friend Inner As SqliteConnection
 
-        Public ReadOnly Property State As ConnectionState
-            Get
-                If Inner Is Nothing Then Return ConnectionState.Closed
-                Return Inner.State
-            End Get
-        End Property
-
         Public Sub Open()
             Dim m As Match = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase)
             Dim file As String = m.Groups(1).Value.Replace("\"c, Path.DirectorySeparatorChar)

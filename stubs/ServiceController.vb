@@ -9,8 +9,6 @@ Namespace Global.System.ServiceProcess
 
     Public Enum ServiceControllerStatus
         Stopped = 1
-        StartPending = 2
-        StopPending = 3
         Running = 4
     End Enum
 

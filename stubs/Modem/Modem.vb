@@ -64,7 +64,7 @@ Module Modem
     Private Function Answer(ByVal cmd As String, ByVal imei As String) As String
         Const OK As String = vbCrLf & "OK" & vbCrLf
         Select Case True
-            Case cmd.StartsWith("AT+CPMS="), cmd = "AT+CMGL=?", cmd = "AT"
+            Case cmd.StartsWith("AT+CPMS="), cmd = "AT+CMGL=?"
                 Return OK
             Case cmd = "AT+CMGL=0"
                 TakeSpool()
