@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The main window: one of the screens made in main at a time, chosen from the buttons. While the
-''' copy is not registered, lblNotReg blinks on tmrReg; chkRegister stops both once a key is accepted.
+''' copy is not registered, lblNotReg blinks on tmrReg (chkRegister stops both once a key is accepted)
+''' and closeSupervisorSMS ends the supervisor and stops the service.
 ''' </summary>
 Public Class frmMain
 
@@ -13,6 +14,7 @@ Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblNotReg.Visible = Not GD.IsReg
         tmrReg.Enabled = Not GD.IsReg
+        If Not GD.IsReg Then closeSupervisorSMS()
         ShowScreen(GD.UCInbox)
     End Sub
 

@@ -48,6 +48,25 @@ Public Class ClientTests
     End Sub
 
     <Fact>
+    Public Sub MainWindowStopsTheServiceOfACopyNotRegistered()
+        modMain.GD.UCInbox = New ucInbox
+        For Each registered In {True, False}
+            SupervisorTickets.modMain.chkService()
+            Dim service = Process.GetProcessById(SupervisorTests.ServicePid())
+            modMain.GD.IsReg = registered
+            Dim f As New frmMain
+            f.Show()
+            f.Close()
+            Assert.Equal(registered, Not service.HasExited)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheVersionFromSettings()
+        Assert.Equal("0.1 Beta", Host(New ucAbout).lblVersion.Text)
+    End Sub
+
+    <Fact>
     Public Sub RegisterShowsTheModemSerialAndRefusesAWrongKey()
         Trial(Nothing, Nothing)
         Dim f As New frmRegister With {.Tag = "/dev/ttyACM0"}

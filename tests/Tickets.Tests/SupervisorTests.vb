@@ -5,7 +5,7 @@ Public Class SupervisorTests
     Private Shared ReadOnly LockFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SrvcTickets.lock")
 
     ' The pid of the running service, or 0.
-    Private Shared Function ServicePid() As Integer
+    Friend Shared Function ServicePid() As Integer
         For i As Integer = 1 To 50
             Try
                 Dim p = Process.GetProcessById(CInt(File.ReadAllText(LockFile).Trim))
