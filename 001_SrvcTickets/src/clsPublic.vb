@@ -104,13 +104,15 @@ Public NotInheritable Class clsPublic
             End Try
         End Sub
         Private Function getGSMInformation(ByVal port As IO.Ports.SerialPort)
+            Dim deadline As Date
             Dim str As String, name As String, imei As String, tmp As String, imsi As String, model As String, _
             Manufact As String, Version As String, telname As String, networkinfo As String
             Try
                 port.DiscardOutBuffer()
                 port.WriteLine("AT+CGMI" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -120,7 +122,8 @@ Public NotInheritable Class clsPublic
                 port.DiscardOutBuffer()
                 port.WriteLine("AT+CGMR" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -130,7 +133,8 @@ Public NotInheritable Class clsPublic
                 port.DiscardOutBuffer()
                 port.WriteLine("AT+CGMM" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -140,7 +144,8 @@ Public NotInheritable Class clsPublic
                 port.DiscardOutBuffer()
                 port.WriteLine("AT+CGSN" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -150,7 +155,8 @@ Public NotInheritable Class clsPublic
                 port.DiscardOutBuffer()
                 port.WriteLine("AT+CIMI" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -160,7 +166,8 @@ Public NotInheritable Class clsPublic
                 port.DiscardOutBuffer()
                 port.WriteLine("AT+COPS?" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -170,7 +177,8 @@ Public NotInheritable Class clsPublic
                 port.DiscardOutBuffer()
                 port.WriteLine("ATI" & vbCrLf)
                 tmp = ""
-                Do Until Right(tmp.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(tmp.Trim, 2) = "OK" Or Now > deadline
                     str = port.ReadExisting
                     tmp += str
                     If Right(tmp.Trim, 5) = "ERROR" Then Exit Do
@@ -309,6 +317,7 @@ Public NotInheritable Class clsPublic
         End Sub
 
         Public Sub ReadSMS(ByVal port As IO.Ports.SerialPort, ByVal portData As String, ByRef smsCount As Integer)
+            Dim deadline As Date
             Dim count As Integer = 0
             Try
 
@@ -323,7 +332,8 @@ Public NotInheritable Class clsPublic
                 portData = ""
 
 
-                Do Until Right(portData.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(portData.Trim, 2) = "OK" Or Now > deadline
                     Dim str As String = port.ReadExisting
                     portData += str
                     If Right(portData.Trim, 5) = "ERROR" Then Exit Do
@@ -364,6 +374,8 @@ Public NotInheritable Class clsPublic
                                 smsIdVal = "RECEIVED" & (cmd.ExecuteScalar + 1).ToString
                                 smsCountVal = 1
                                 smsIndexVal = 1
+                            Case Else
+                                Continue For
                         End Select
 
                         saveHexSms(smsIdVal, SmsID, smsCountVal, smsIndexVal)
@@ -386,6 +398,7 @@ Public NotInheritable Class clsPublic
                     da.SelectCommand.Parameters.AddWithValue("@ID", reader("ID"))
                     Dim dtTmp As New DataTable
                     da.Fill(dtTmp)
+                    dtTmp.DefaultView.Sort = "SmsIndx" : dtTmp = dtTmp.DefaultView.ToTable
                     If dtTmp.Rows.Count = Val(dtTmp.Rows(0)("SmsCount")) Then
 
                         If Left(dtTmp.Rows(0)("ID"), 8) = "RECEIVED" Then
@@ -442,6 +455,7 @@ Public NotInheritable Class clsPublic
                 Loop
                 reader.Close()
                 reader = Nothing
+                smsCount = count
                 portData = ""
 
             Catch ex As Exception
@@ -461,7 +475,7 @@ Public NotInheritable Class clsPublic
             Dim From As String, smsTime As String, sms As String
             If result <> "" Then
                 From = result.Split(Chr(1))(0)
-                smsTime = Now.ToString("dd/MM/yyyy hh:mm:ss", System.Globalization.CultureInfo.CreateSpecificCulture("en-us"))
+                smsTime = CDate(result.Split(Chr(1))(1)).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.CreateSpecificCulture("en-us"))
                 sms = result.Split(Chr(1))(2)
 
 
@@ -469,6 +483,7 @@ Public NotInheritable Class clsPublic
             End If
         End Sub
         Public Sub DeleteReadSMS(ByVal port As IO.Ports.SerialPort, ByVal portData As String)
+            Dim deadline As Date
             Dim count As Integer = 0
             Try
                 portData = ""
@@ -478,7 +493,8 @@ Public NotInheritable Class clsPublic
                 port.WriteLine("AT+CMGD=1,2" + vbCrLf)
 
 
-                Do Until Right(portData.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do Until Right(portData.Trim, 2) = "OK" Or Now > deadline
                     Dim str As String = port.ReadExisting
                     portData += str
                     If Right(portData.Trim, 5) = "ERROR" Then Exit Sub
@@ -606,7 +622,7 @@ Public NotInheritable Class clsPublic
        ByVal tbl As String, Optional ByVal cols As String = "", _
        Optional ByVal vals As String = "", Optional ByVal colPK As String = "")
             Dim cols_arr As String() = cols.Split("|")
-            Dim vals_arr As String() = vals.Split("|")
+            Dim vals_arr As String() = vals.Split(New Char() {"|"c}, cols_arr.Length)
             Dim colPk_arr As String() = colPK.Split("|")
             Dim strSql As String = ""
             Select Case operation
@@ -672,7 +688,7 @@ Public NotInheritable Class clsPublic
        ByVal tbl As String, ByVal cols As String, _
        ByVal vals As String, ByVal colPK As String)
             Dim cols_arr As String() = cols.Split("|")
-            Dim vals_arr As String() = vals.Split("|")
+            Dim vals_arr As String() = vals.Split(New Char() {"|"c}, cols_arr.Length)
             Dim colPk_arr As String() = colPK.Split("|")
             Dim strSql As String = ""
             Select Case operation
@@ -735,6 +751,7 @@ Public NotInheritable Class clsPublic
             Next
 
             cmd.ExecuteNonQuery()
+            con.Close()
         End Sub
 
         Public Sub FillCmbDB(ByVal strSql As String, ByVal cmb As ComboBox, ByVal display As String, ByVal value As String)
@@ -808,7 +825,7 @@ Public NotInheritable Class clsPublic
             Try
                 Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(strSql, con)
 
-                Dim reader As MySql.Data.MySqlClient.MySqlDataReader = cmd.ExecuteReader
+                Dim reader As MySql.Data.MySqlClient.MySqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
                 If read Then reader.Read()
                 Return reader
             Catch ex As Exception

@@ -163,6 +163,7 @@ Module modMain
         End Try
     End Sub
     Friend Sub openPort()
+        Dim deadline As Date
         Try
             If GD.SPort.IsOpen And Not GD.SPort Is Nothing Then GD.SPort.Close()
             With GD.SPort
@@ -181,9 +182,11 @@ Module modMain
                 .DiscardOutBuffer()
                 .DiscardInBuffer()
                 .WriteLine(("AT+CPMS=" & Chr(34) & "SM" & Chr(34) & "," & Chr(34) & "SM" & Chr(34) & "," & Chr(34) & "SM" & Chr(34)) + vbCrLf)
-                Do While Not Right(strRrecieve.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do While Not Right(strRrecieve.Trim, 2) = "OK" And Now < deadline
                     strTemp = .ReadExisting
                     strRrecieve &= strTemp
+                    If Right(strRrecieve.Trim, 5) = "ERROR" Then Exit Do
                 Loop
             End With
             chkSupportAT()
@@ -201,6 +204,7 @@ Module modMain
         GD.DB.ExecuteNonQuery("Update", "Settings", "PortConnect|PortSupport", Val(GD.PortConnect).ToString & "|" & Val(GD.PortSupport).ToString)
     End Sub
     Private Sub chkSupportAT()
+        Dim deadline As Date
         On Error Resume Next
         Dim strRrecieve As String = ""
         Dim strTemp As String
@@ -212,7 +216,8 @@ Module modMain
                 .DiscardInBuffer()
                 .WriteLine("AT+CMGL=?" + vbCrLf)
                 strRrecieve = ""
-                Do While Not Right(strRrecieve.Trim, 2) = "OK"
+                deadline = Now.AddSeconds(5)
+                Do While Not Right(strRrecieve.Trim, 2) = "OK" And Now < deadline
                     strTemp = .ReadExisting
                     strRrecieve &= strTemp
                     If Right(strRrecieve.Trim, 5) = "ERROR" Then
@@ -253,7 +258,7 @@ Module modMain
                 msg = rr("Sms")
                 Dim sendDate As String
                 sendDate = rr("Time")
-                GD.DB.ExecuteNonQuery("Add", "Inbox", "ID|MobileNo|Msg|MsgDate", id.ToString & "|" & userMobile & "|" & msg & "|" & sendDate)
+                GD.DB.ExecuteNonQuery("Add", "Inbox", "ID|MobileNo|MsgDate|Msg", id.ToString & "|" & userMobile & "|" & sendDate & "|" & msg)
             Loop
             GD.DB.ExecuteNonQuery("Delete", "TxtSMS")
             rr.Close()
@@ -282,18 +287,21 @@ Module modMain
                     rrMS = GD.DB.ExecuteMySQL("Select * from tblaccounts where ID >" + maxID.ToString,, conMySQL)
                 End If
             End If
+            rr.Close()
             Do While rrMS.Read
                 If maxID >= rrMS("id") Then Continue Do
                 Dim rrClient As MySqlDataReader = getClientUserID(rrMS("userID"))
+                If Not rrClient.HasRows Then rrClient.Close() : Continue Do
                 Dim uMobile As String
                 If GD.FieldChk Then
                     uMobile = convertBloB(rrClient("value"))
                 Else
                     uMobile = convertBloB(rrClient("phonenumber"))
                 End If
-                If Not IsNumeric(uMobile) Then Continue Do
+                If Not IsNumeric(uMobile) Then rrClient.Close() : Continue Do
                 Dim uName As String
                 uName = convertBloB(rrClient("firstname"))
+                rrClient.Close()
                 Dim txtMsg As String = "عزيزي العميل " + uName + " تم استلام مبلغ " + rrMS("amountin").ToString
                 txtMsg &= " لقاء فاتورة رقم " + rrMS("invoiceid").ToString + " شكرا لتعاملك" & vbCrLf
                 txtMsg &= GD.EndSMS
@@ -326,18 +334,21 @@ Module modMain
                     rrMS = GD.DB.ExecuteMySQL("Select * from tblinvoices where status='Unpaid' and ID >" + maxID.ToString,, conMySQL)
                 End If
             End If
+            rr.Close()
             Do While rrMS.Read
                 If maxID >= rrMS("id") Then Continue Do
                 Dim rrClient As MySqlDataReader = getClientUserID(rrMS("userID"))
+                If Not rrClient.HasRows Then rrClient.Close() : Continue Do
                 Dim uMobile As String
                 If GD.FieldChk Then
                     uMobile = convertBloB(rrClient("value"))
                 Else
                     uMobile = convertBloB(rrClient("phonenumber"))
                 End If
-                If Not IsNumeric(uMobile) Then Continue Do
+                If Not IsNumeric(uMobile) Then rrClient.Close() : Continue Do
                 Dim uName As String
                 uName = convertBloB(rrClient("firstname"))
+                rrClient.Close()
                 Dim txtMsg As String = "عزيزي العميل " + uName + " نشعركم بصدور فاتورة رقم " + rrMS("id").ToString
                 txtMsg &= " بمبلغ " + rrMS("total").ToString & vbCrLf
                 txtMsg &= GD.EndSMS
@@ -370,14 +381,16 @@ Module modMain
                 Dim rr As MySqlClient.MySqlDataReader
 
                 rr = getClientUserID(tbl.Rows(i).Item("UserID"))
+                If Not rr.HasRows Then rr.Close() : Continue For
                 Dim uMobile As String, uName As String, txtMsg As String
                 If GD.FieldChk Then
                     uMobile = convertBloB(rr("value"))
                 Else
                     uMobile = convertBloB(rr("phonenumber"))
                 End If
-                If Not IsNumeric(uMobile) Then Continue For
+                If Not IsNumeric(uMobile) Then rr.Close() : Continue For
                 uName = convertBloB(rr("firstname"))
+                rr.Close()
                 txtMsg = "عزيزي العميل " + uName + " نشعركم أن الفاتورة رقم " + tbl.Rows(i).Item("id").ToString
                 txtMsg &= " بمبلغ " + tbl.Rows(i).Item("total").ToString + " لم يتم سدادها ونأسف لإيقاف الخدمة" & vbCrLf
 
@@ -435,7 +448,7 @@ Module modMain
     Private Function SaveOutBox(ByVal mobileNo As String, ByVal sms As String, Optional ByVal inboxID As Integer = 0) As Integer
         Dim id As Integer, fld As String, val As String
         id = GD.DB.GetMax("OutBox", "ID")
-        Dim sendDate As String = Now.ToString("dd/MM/yyyy hh:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
+        Dim sendDate As String = Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
         fld = "ID|MobileNo|Sender|Msg|MsgDate"
         val = id.ToString & "|" & mobileNo & "|" & GD.smsSender & "|" & sms & "|" & sendDate
         If inboxID > 0 Then fld &= "|InboxID" : val &= "|" & inboxID.ToString
@@ -639,12 +652,14 @@ Module modMain
                     openConMySql(con2)
                     strQry = "Select id,firstname from tblclients where id=" + rr("relid").ToString
                     tbl = GD.DB.FillMySqlDT(strQry, con2)
+                    con2.Close()
                 End If
             Else
-                If Not IsNumeric(phoneNumber) Then Return Nothing
+                If Not IsNumeric(phoneNumber) Then con.Close() : Return Nothing
                 strQry = "Select id,firstname from tblclients where phonenumber=" & phoneNumber
                 tbl = GD.DB.FillMySqlDT(strQry, con)
             End If
+            con.Close()
             Return tbl
         Catch ex As Exception
             Return Nothing
@@ -678,6 +693,7 @@ Module modMain
         strQry2 = "Select * from tblaffiliates where clientid=" & clientID.ToString
         tbl2 = New DataTable
         tbl2 = GD.DB.FillMySqlDT(strQry2, con3)
+        con3.Close()
         If tbl2.Rows.Count > 0 Then tReturn = tbl2
         Return tReturn
     End Function
@@ -687,8 +703,8 @@ Module modMain
         Dim strQry3 As String, rr As MySqlClient.MySqlDataReader
         strQry3 = "Select count(*) as C from tblaffiliatesaccounts  where affiliateid=" & affiliatesID.ToString
         rr = GD.DB.ExecuteMySQL(strQry3, True, con4)
-        If rr.HasRows Then Return rr("C")
-        Return 0
+        getRegCount = If(rr.HasRows, rr("C"), 0)
+        rr.Close()
     End Function
     Private Sub getTblTicketPredefinedReplies()
         Try
@@ -762,18 +778,21 @@ Module modMain
                 rrMS = GD.DB.ExecuteMySQL(strsql, False, conMS)
             End If
         End If
+        rr.Close()
         Do While rrMS.Read
             If MaxID >= rrMS("id") Then Continue Do
             Dim rrClient As MySqlClient.MySqlDataReader = getClientUserID(rrMS("userID"))
+            If Not rrClient.HasRows Then rrClient.Close() : Continue Do
             Dim uMobile As String
             If GD.FieldChk Then
                 uMobile = convertBloB(rrClient("value"))
             Else
                 uMobile = convertBloB(rrClient("phonenumber"))
             End If
-            If Not IsNumeric(uMobile) Then Continue Do
+            If Not IsNumeric(uMobile) Then rrClient.Close() : Continue Do
             Dim uName As String
             uName = convertBloB(rrClient("firstname"))
+            rrClient.Close()
             Dim txtMsg As String = "عزيزي العميل " & uName & " تم الرد على تذكرة الدعم الفني رقم " & rrMS("tid").ToString
             txtMsg &= "  للاطلاع على التذكرة ادخل إلى حسابك في موقع " & GD.domain & " أو اضغط على الرابط " & GD.domain & "/viewticket.php?tid=" & rrMS("tid").ToString
             txtMsg &= vbCrLf & GD.EndSMS
@@ -823,7 +842,8 @@ Module modMain
                 streamResponse = New StreamReader(GETresponse.GetResponseStream())
             Finally
             End Try
-            Return (streamResponse.ReadToEnd())
+            SendSMS = streamResponse.ReadToEnd()
+            GETresponse.Close()
         Catch ex As Exception
             GD.errors.ErrLogger(ex.Message, Erl, "modMain", "SendSMS", GD.SPort)
         End Try
@@ -871,12 +891,12 @@ Module modMain
             Do While rr.Read
                 Dim result As Integer
                 result = SendSMS(GD.smsUser, GD.smsPass, rr("MobileNo"), GD.smsSender, rr("Msg"))
-                Dim sendDate As String = Now.ToString("dd/MM/yyyy hh:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
+                Dim sendDate As String = Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
                 If result = 1 Then
                     GD.DB.ExecuteNonQuery("Delete", "OutBox", "ID", rr("ID").ToString, "ID")
                     Dim id As Integer
                     id = GD.DB.GetMax("Sent", "ID")
-                    GD.DB.ExecuteNonQuery("Add", "Sent", "ID|MobileNo|Sender|Msg|MsgDate|InboxID", id.ToString + "|" + rr("MobileNo") + "|" + GD.smsSender + "|" + rr("Msg") + "|" + sendDate + "|" + rr("InboxID").ToString)
+                    GD.DB.ExecuteNonQuery("Add", "Sent", "ID|MobileNo|Sender|MsgDate|InboxID|Msg", id.ToString + "|" + rr("MobileNo") + "|" + GD.smsSender + "|" + sendDate + "|" + rr("InboxID").ToString + "|" + rr("Msg"))
                 Else
                     GD.DB.ExecuteNonQuery("Update", "OutBox", "Result|ID", sendResult(result) + "|" + rr("ID").ToString, "ID")
                 End If
@@ -909,12 +929,12 @@ Module modMain
             If Year(Now.Date) < 1900 Then
                 Dim hijriObject As New GregorianCalendar
                 d = hijriObject.GetDayOfMonth(Now.AddDays(-1))
-                m = hijriObject.GetMonth(Now)
-                y = hijriObject.GetYear(Now)
+                m = hijriObject.GetMonth(Now.AddDays(-1))
+                y = hijriObject.GetYear(Now.AddDays(-1))
             Else
                 d = DateAndTime.Day(Now.AddDays(-1))
-                m = Month(Now)
-                y = Year(Now)
+                m = Month(Now.AddDays(-1))
+                y = Year(Now.AddDays(-1))
             End If
         Catch ex As Exception
             GD.errors.ErrLogger(ex.Message, Erl, "modMain", "GetYeasterday", GD.SPort)

@@ -82,12 +82,14 @@ Public NotInheritable Class clsPublic
         End Sub
 
         ''' <summary>
-        ''' Sends each AT query in turn and reads until the accumulated reply ends in OK or ERROR.
+        ''' Sends each AT query in turn and reads until the accumulated reply ends in OK or ERROR,
+        ''' or for at most 5 seconds.
         ''' The return type is Object. Any exception, including one from an ERROR reply that lacks
         ''' the expected lines, falls through the Catch and the result is Nothing, which the logger
         ''' writes as an empty line.
         ''' </summary>
         Private Function getGSMInformation(ByVal port As System.IO.Ports.SerialPort)
+            Dim deadline As Date
             Dim i As Integer = 1
             Try
                 i = 2
@@ -109,7 +111,8 @@ Public NotInheritable Class clsPublic
                 Dim tempdata As String = ""
                 Dim td As String
                 i = 6
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 7
                     td = port.ReadExisting()
                     i = 8
@@ -132,7 +135,8 @@ Public NotInheritable Class clsPublic
                 i = 14
                 tempdata = ""
                 i = 15
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 16
                     td = port.ReadExisting()
                     i = 17
@@ -152,7 +156,8 @@ Public NotInheritable Class clsPublic
                 i = 23
                 tempdata = ""
                 i = 24
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 25
                     td = port.ReadExisting()
                     i = 26
@@ -172,7 +177,8 @@ Public NotInheritable Class clsPublic
                 i = 32
                 tempdata = ""
                 i = 33
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 34
                     td = port.ReadExisting()
                     i = 35
@@ -192,7 +198,8 @@ Public NotInheritable Class clsPublic
                 i = 41
                 tempdata = ""
                 i = 42
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 43
                     td = port.ReadExisting()
                     i = 44
@@ -212,7 +219,8 @@ Public NotInheritable Class clsPublic
                 i = 50
                 tempdata = ""
                 i = 51
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 52
                     td = port.ReadExisting()
                     i = 53
@@ -235,7 +243,8 @@ Public NotInheritable Class clsPublic
                 i = 59
                 tempdata = ""
                 i = 60
-                While (Right(tempdata.Trim, 2) <> "OK")
+                deadline = Now.AddSeconds(5)
+                While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
                     i = 61
                     td = port.ReadExisting()
                     i = 62
@@ -365,6 +374,7 @@ Public NotInheritable Class clsPublic
         ''' portData is ByVal, so clearing it here has no effect for the caller.
         ''' </summary>
         Public Sub ReadSMS(ByVal port As System.IO.Ports.SerialPort, ByVal portData As String, ByRef smsCount As Integer)
+            Dim deadline As Date
             Dim i As Integer = 1
             Dim index As Integer = 0
             Dim savedCount As Integer
@@ -384,7 +394,8 @@ Public NotInheritable Class clsPublic
                 portData = ""
                 i = 9
                 Dim ss As String
-                While Right(portData.Trim, 2) <> "OK"
+                deadline = Now.AddSeconds(5)
+                While Right(portData.Trim, 2) <> "OK" And Now < deadline
                     i = 10
                     ss = port.ReadExisting
                     i = 11
@@ -465,6 +476,8 @@ Public NotInheritable Class clsPublic
                             i = 41
                             SmsIndex = 1
                             i = 42
+                        Case Else
+                            GoTo devent
                     End Select
                     i = 43
                     saveHexSms(SmsId, result, partCount, SmsIndex)
@@ -506,6 +519,7 @@ devent:
                     Dim DT1 As New DataTable
                     i = 58
                     DA.Fill(DT1)
+                    DT1.DefaultView.Sort = "SmsIndx" : DT1 = DT1.DefaultView.ToTable
                     i = 59
                     ' DT1 always has at least one row here, because the ID came from HexSms
                     ' itself.
@@ -619,7 +633,7 @@ devent:
                     GD.DB.ExecuteNonQuery("Delete", "HexSms", "", "", "")
                 End If
                 i = 99
-                GD.Errors.ErrLogger(ex.Message, Erl, "clsPublic", "ReadSMS", port)
+                GD.Errors.ErrLogger(ex.Message, i, "clsPublic", "ReadSMS", port)
                 i = 100
                 ErrorMsgBox(ex.Message, GD.Title, False)
                 i = 101
@@ -639,6 +653,7 @@ devent:
         ''' used only as a local buffer.
         ''' </summary>
         Public Sub DeleteReadSMS(ByVal port As System.IO.Ports.SerialPort, ByVal portData As String)
+            Dim deadline As Date
             Dim i As Integer = 1
             Dim index As Integer = 0
             i = 2
@@ -653,7 +668,8 @@ devent:
                 port.WriteLine("AT+CMGD=1,2" & vbCrLf)
                 i = 7
                 Dim ss As String
-                While Right(portData.Trim, 2) <> "OK"
+                deadline = Now.AddSeconds(5)
+                While Right(portData.Trim, 2) <> "OK" And Now < deadline
                     i = 8
                     ss = port.ReadExisting
                     i = 9
@@ -761,7 +777,7 @@ devent:
                             ByVal colPK As String)
 
             Dim arrCol() As String = cols.Split(CType("|", Char))
-            Dim arrVal() As String = vals.Split(CType("|", Char))
+            Dim arrVal() As String = vals.Split(New Char() {"|"c}, arrCol.Length)
             Dim arrColPK() As String = colPK.Split(CType("|", Char))
             Dim sql As String
             Select Case operation
@@ -801,7 +817,8 @@ devent:
                     Next
             End Select
             Dim cmd As New OleDb.OleDbCommand(sql, GD.Con)
-            ' Parameters come only from cols and vals, bound by position. For Delete, the key
+            ' Parameters come only from cols and vals, bound by position; the last value keeps any
+            ' "|" it holds. For Delete, the key
             ' columns and values must be passed in cols and vals in the same order as colPK, as
             ' ReadSMS does. Empty cols add no parameters.
             For i As Integer = 0 To arrCol.Length - 1

@@ -20,9 +20,9 @@ Public Class frmReply
             If Me.txtMsg.Text = "" Then Exit Function
             MaxId = GD.DB.GetMax("OutBox", "ID")
             ' Values follow the field-list order, joined by "|", with the signature on a new line
-            ' after the text.
-            GD.DB.ExecuteNonQuery("Add", "OutBox", "ID|MobileNo|Sender|Msg|MsgDate", _
-                                  MaxId.ToString + "|" + Me.Tag + "|" + GD.SmsSender + "|" + Me.txtMsg.Text + vbNewLine + GD.EndSMS + "|" + Now, "")
+            ' after the text. The text goes last, so a "|" in it stays in the text.
+            GD.DB.ExecuteNonQuery("Add", "OutBox", "ID|MobileNo|Sender|MsgDate|Msg", _
+                                  MaxId.ToString + "|" + Me.Tag + "|" + GD.SmsSender + "|" + Now + "|" + Me.txtMsg.Text + vbNewLine + GD.EndSMS, "")
         Catch ex As Exception
             GD.Errors.ErrLogger(ex.Message, Erl, Me.Name, "SaveOutBox", Nothing)
             ErrorMsgBox(ex.Message, GD.Title, False)

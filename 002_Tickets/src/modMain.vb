@@ -153,7 +153,8 @@ Module modMain
             End
 
         Catch ex As Exception
-
+            Call New clsPublic.Errors().ErrLogger(ex.Message, Erl, "modMain", "Sub main")
+            ErrorMsgBox(ex.Message, GD.Title, False)
             End
 
         End Try
@@ -572,12 +573,14 @@ Module modMain
                 If rd.HasRows Then
                     i = 3
                     sql = "Select * from tblclients where id=" & rd("relid").ToString
+                    rd.Close()
 
                     i = 5
                     dt = GD.DB.FillMySqlDT(sql)
                     i = 6
                     Return dt
                 Else
+                    rd.Close()
                     Return Nothing
                 End If
             Else
@@ -725,6 +728,7 @@ Module modMain
 
             ' Read the whole contents
             Dim str21 As String = reader.ReadToEnd()
+            response.Close()
             If str21 = "1020" Then
                 Exit Sub
             End If
@@ -741,6 +745,7 @@ Module modMain
 
 
         Catch ex As Exception
+            GD.Errors.ErrLogger(ex.Message, Erl, "modMain", "getCmbSmsSender")
 
         End Try
 
@@ -897,6 +902,7 @@ L0:
 
         Next
 
+        If s = "" Then Exit Sub
         clsPublic.General.FillCombo(s.Remove(s.Length - 1, 1), cmbPorts)
 
     End Sub

@@ -8,7 +8,9 @@ Public Class ucClasses
         Dim strSQL As String = "Select * from SMSStart where SMSStart='" & Replace(txtStartSMS.Text, "'", "''") & "'"
         Dim MyRd As OleDb.OleDbDataReader
         MyRd = GD.DB.ExecuteSQL(strSQL, True)
-        If MyRd.HasRows Then
+        Dim found As Boolean = MyRd.HasRows
+        MyRd.Close()
+        If found Then
             Return True
         Else
             Return False
@@ -162,8 +164,8 @@ Public Class ucClasses
         If dg.RowCount = 0 Then Exit Sub
         ' Only an explicit No cancels the delete.
         If MessageBox.Show(("هل أنت متأكد من الحذف...؟؟؟"), GD.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then Exit Sub
-        GD.DB.ExecuteNonQuery("Delete", "Classes", "DeptNo", cmbDeptNo.SelectedValue, "DeptNo")
-        GD.DB.ExecuteNonQuery("Delete", "SMSStart", "DeptNo", cmbDeptNo.SelectedValue, "DeptNo")
+        GD.DB.ExecuteNonQuery("Delete", "Classes", "DeptNo", dg.CurrentRow.Cells("DeptNo").Value, "DeptNo")
+        GD.DB.ExecuteNonQuery("Delete", "SMSStart", "DeptNo", dg.CurrentRow.Cells("DeptNo").Value, "DeptNo")
         btnNew_Click(sender, e)
         refDGData()
     End Sub

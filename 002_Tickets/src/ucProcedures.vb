@@ -36,12 +36,13 @@ Public Class ucProcedures
         Dim HistValues As String
         Dim HistFields As String
         ' The fixed en-US culture keeps digits and separators the same whatever the machine's
-        ' region. hh is a 12-hour hour with no AM/PM, so 14:07:09 is stored as 02:07:09.
-        Dim msgDate As String = Now.ToString("dd/MM/yyyy hh:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
+        ' region. HH is the 24-hour hour.
+        Dim msgDate As String = Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.CreateSpecificCulture("en-us"))
 
-        ' The field names and values are paired by position, five of each, separated by "|".
-        HistFields = "ID|MobileNo|Sender|Msg|MsgDate"
-        HistValues = Id.ToString & "|" & mobileNo & "|" & GD.SmsSender & "|" & sms & "|" & msgDate
+        ' The field names and values are paired by position, five of each, separated by "|". The
+        ' text goes last, so a "|" in it stays in the text.
+        HistFields = "ID|MobileNo|Sender|MsgDate|Msg"
+        HistValues = Id.ToString & "|" & mobileNo & "|" & GD.SmsSender & "|" & msgDate & "|" & sms
 
         GD.DB.ExecuteNonQuery("Add", "OutBox", HistFields, HistValues, "")
     End Function
@@ -81,8 +82,8 @@ Public Class ucProcedures
 13:             dtMobileNo = getClientUserID(dtInvs.Rows(i).Item("UserID"))
 
                 ' GD.FieldChk chooses the "value" column or the "phonenumber" column as the mobile
-                ' source. Only row 0 is read. An empty result throws, and the Catch then ends the
-                ' whole run.
+                ' source. Only row 0 is read. An invoice whose client has no row is skipped.
+                If dtMobileNo.Rows.Count = 0 Then GoTo 25
                 If GD.FieldChk Then
 14:                 MyMobNo = convertBloB(dtMobileNo.Rows(0).Item("value"))
 15:
@@ -254,6 +255,7 @@ Public Class ucProcedures
             For count = 0 To dtProducts.Rows.Count - 1
 27:             dtMobileNo = New DataTable
 28:             dtMobileNo = getClientUserID(dtProducts.Rows(count).Item("userid"))
+                If dtMobileNo.Rows.Count = 0 Then GoTo 38
                 If GD.FieldChk Then
 29:                 mobile = convertBloB(dtMobileNo.Rows(0).Item("value"))
                 Else

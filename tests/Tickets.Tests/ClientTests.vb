@@ -109,6 +109,8 @@ Public Class ClientTests
         uc.btnSave.PerformClick()
         Assert.Equal("3:Sales", Local("select DeptNo || ':' || ClassName from Classes").Rows(0)(0))
         Run(uc, "dg_CellClick", uc.dg, New DataGridViewCellEventArgs(0, 0))
+        ' After New the combo shows another department; the grid's row is the one deleted.
+        uc.btnNew.PerformClick()
         Answer(DialogResult.Yes)
         uc.btnDelete.PerformClick()
         Assert.Equal(0, Local("select * from Classes").Rows.Count)
@@ -185,6 +187,32 @@ Public Class ClientTests
         uc.btnDelete.PerformClick()
         Assert.Equal(0, Local("select * from Inbox").Rows.Count)
         Assert.Equal({"other answer"}, Local("select Msg from Sent").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub ReplyIsQueuedWithItsWholeText()
+        Dim f As New frmReply With {.Tag = Mobile}
+        f.Show()
+        f.txtMsg.Text = "نعم | لا"
+        f.btnSend.PerformClick()
+        Dim queued = Local("select MobileNo, Msg from OutBox").Rows
+        Assert.Equal(Mobile, queued(0)(0))
+        Assert.StartsWith("نعم | لا" & vbNewLine, CStr(queued(0)(1)))
+    End Sub
+
+    <Fact>
+    Public Sub UnpaidInvoicesAreNotifiedOncePerClient()
+        Billing("delete from tblinvoices")
+        Billing("insert into tblinvoices values (60, 99, curdate(), curdate(), 9, 'Unpaid', ''), (61, 1, curdate(), curdate(), 100, 'Unpaid', ''), " &
+                "(62, 1, curdate(), curdate(), 50, 'Unpaid', '')")
+        Dim uc = Host(New ucProcedures)
+        Answer(DialogResult.OK)
+        uc.btnForAll.PerformClick()
+        Dim queued = Local("select Msg, MsgDate from OutBox").Rows
+        Assert.Equal(1, queued.Count)
+        Assert.Contains("نشعركم بصدور فاتورة رقم 61 بمبلغ 100.00", CStr(queued(0)(0)))
+        Dim at As Date = Date.ParseExact(CStr(queued(0)(1)), "dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        Assert.True(Math.Abs((Now - at).TotalMinutes) < 1)
     End Sub
 
     <Fact>

@@ -6,6 +6,7 @@ Public Class ServiceTests
     Private Const Arabic As String = "07911326040000F0040C916956103254760008622151220000000C063300200633062406270644"
     Private Const Part1 As String = "07911326040000F0440C91695610325476000062215122000000100500030A0201A061391DF4769741"
     Private Const Part2 As String = "07911326040000F0440C916956103254760000622151220000000F0500030A0202E061391D44BFBF01"
+    Private Const Pipe As String = "07911326040000F0040C91695610325476000862215122000000060061007C0062"
 
     Public Sub New()
         StartService()
@@ -29,13 +30,16 @@ Public Class ServiceTests
 
     <Fact>
     Public Sub ReceivedSmsBecomeInboxRows()
-        Receive(Hello, Arabic, Part1, Part2)
+        ' The parts of a long message arrive out of order; a text may hold "|".
+        Receive(Hello, Arabic, Part2, Part1, Pipe)
         Tick("tmrReadSMS_Tick")
         Dim rows = Local("select MobileNo, Msg from Inbox order by ID").Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1)).ToArray
-        Assert.Equal({Mobile & ":Hello world", Mobile & ":س سؤال", Mobile & ":Part onepart two"}, rows)
+        Assert.Equal({Mobile & ":Hello world", Mobile & ":س سؤال", Mobile & ":Part onepart two", Mobile & ":a|b"}, rows)
+        ' The time is the one the message carries, on a 24-hour clock.
+        Assert.Equal("15/12/2026 22:00:00", Local("select MsgDate from Inbox order by ID").Rows(0)(0))
         Assert.Equal(0, Local("select * from HexSms").Rows.Count)
         Tick("tmrReadSMS_Tick")
-        Assert.Equal(3, Local("select * from Inbox").Rows.Count)
+        Assert.Equal(4, Local("select * from Inbox").Rows.Count)
     End Sub
 
     <Fact>
@@ -134,6 +138,7 @@ Public Class ServiceTests
     <Fact>
     Public Sub PaymentNewInvoiceAndOverdueInvoiceNotices()
         Billing("delete from tblinvoices") : Billing("delete from tblaccounts")
+        Local("update Settings set MaxPay=0, MaxIssued=0")
         Billing("insert into tblaccounts values (3, 1, 100, 44)")
         Billing("insert into tblinvoices values (44, 1, curdate(), curdate() + interval 10 day, 100, 'Unpaid', '')")
         Tick("tmrInvoice_Tick")
@@ -142,26 +147,47 @@ Public Class ServiceTests
         Assert.Contains("تم استلام مبلغ 100.00 لقاء فاتورة رقم 44", texts(0))
         Assert.Contains("نشعركم بصدور فاتورة رقم 44 بمبلغ 100.00", texts(1))
         Local("delete from OutBox")
+        ' A payment and an overdue invoice of a client with no client row are skipped.
+        Billing("insert into tblinvoices values (40, 99, curdate() - interval 40 day, curdate() - interval 10 day, 9, 'Unpaid', '')")
         Billing("insert into tblinvoices values (45, 1, curdate() - interval 40 day, curdate() - interval 10 day, 70, 'Unpaid', '')")
+        Billing("insert into tblaccounts values (4, 99, 9, 40), (5, 1, 70, 45)")
         Tick("tmrInvoice_Tick")
         Tick("tmrInvoice_Tick")
         texts = OutBoxTexts()
+        Assert.Equal(1, texts.Where(Function(t) t.Contains("تم استلام مبلغ 70.00 لقاء فاتورة رقم 45")).Count)
         Assert.Equal(1, texts.Where(Function(t) t.Contains("نشعركم بصدور فاتورة رقم 45")).Count)
         Assert.Equal(1, texts.Where(Function(t) t.Contains("نشعركم أن الفاتورة رقم 45 بمبلغ 70.00 لم يتم سدادها")).Count)
-        Assert.Equal(2, texts.Length)
+        Assert.Equal(3, texts.Length)
         Assert.Equal(" Send", Text.Encoding.UTF8.GetString(CType(Billing("select notes from tblinvoices where id=45").Rows(0)(0), Byte())))
+    End Sub
+
+    Private Shared Function BillingConnections() As Integer
+        Return CInt(Billing("show status like 'Threads_connected'").Rows(0)(1))
+    End Function
+
+    <Fact>
+    Public Sub TicksGiveTheirBillingConnectionsBack()
+        Tick("tmrInvoice_Tick") : Tick("tmrOpenTicket_Tick")
+        Dim before As Integer = BillingConnections()
+        For i As Integer = 1 To 3
+            Billing("insert into tblaccounts (userid, amountin, invoiceid) values (1, 5, 44)")
+            Inbox(i, "966500000000", "دعم help")
+            Tick("tmrInvoice_Tick") : Tick("tmrOpenTicket_Tick")
+        Next
+        Assert.Equal(3, OutBoxTexts().Where(Function(t) t.Contains("تم استلام مبلغ 5.00")).Count)
+        Assert.Equal(before, BillingConnections())
     End Sub
 
     <Fact>
     Public Sub OutBoxIsSentThroughTheGatewayOrKeepsTheReason()
-        Local("insert into OutBox (ID, MobileNo, Sender, Msg, MsgDate, InboxID) values (1, @p0, 'evtelor', 'مرحبا Ahmad', 'x', 4)", Mobile)
+        Local("insert into OutBox (ID, MobileNo, Sender, Msg, MsgDate, InboxID) values (1, @p0, 'evtelor', 'مرحبا | Ahmad', 'x', 4)", Mobile)
         Local("insert into OutBox (ID, MobileNo, Sender, Msg, MsgDate) values (2, '', 'evtelor', 'no number', 'x')")
         Dim before As Integer = GatewayLog().Length
         Tick("tmrReSendOutBox_Tick")
-        Assert.Equal(Mobile & vbTab & "evtelor" & vbTab & "مرحبا Ahmad", GatewayLog().Last)
+        Assert.Equal(Mobile & vbTab & "evtelor" & vbTab & "مرحبا | Ahmad", GatewayLog().Last)
         Assert.Equal(before + 1, GatewayLog().Length)
         Dim sent = Local("select MobileNo, Msg, InboxID from Sent").Rows(0)
-        Assert.Equal({Mobile, "مرحبا Ahmad", "4"}, {sent(0).ToString, sent(1).ToString, sent(2).ToString})
+        Assert.Equal({Mobile, "مرحبا | Ahmad", "4"}, {sent(0).ToString, sent(1).ToString, sent(2).ToString})
         Dim left = Local("select ID, Result from OutBox").Rows
         Assert.Equal(1, left.Count)
         Assert.Equal("هناك بيانات مفقودة،محتوى الرسالة أو الأرقام", left(0)(1))
