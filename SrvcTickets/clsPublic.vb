@@ -343,7 +343,7 @@ Public NotInheritable Class clsPublic
                 Dim smsIdVal As String
                 Dim smsCountVal As String
                 Dim smsIndexVal As String
-                Dim SmsID As String = ""
+                Dim smsPdu As String = ""
                 Dim strSql As String
                 Dim cmd As OleDbCommand
 
@@ -358,11 +358,11 @@ Public NotInheritable Class clsPublic
                         'Do nothing
                     Else
 
-                        SmsID = arrResult(idx).Trim
-                        Select Case SMSDecoder.SMSBase.GetSMSType(SmsID)
+                        smsPdu = arrResult(idx).Trim
+                        Select Case SMSDecoder.SMSBase.GetSMSType(smsPdu)
                             Case SMSDecoder.SMSBase.SMSType.EMS_RECEIVED
 
-                                Dim obj As Object = New SMSDecoder.EMS_RECEIVED(SmsID)
+                                Dim obj As Object = New SMSDecoder.EMS_RECEIVED(smsPdu)
                                 smsIdVal = Left(obj.ie(0).data, Len(obj.ie(0).data) - 4)
                                 smsCountVal = Mid(obj.ie(0).data, Len(obj.ie(0).data) - 3, 2)
                                 smsIndexVal = Right(obj.ie(0).data, 2)
@@ -378,14 +378,14 @@ Public NotInheritable Class clsPublic
                                 Continue For
                         End Select
 
-                        saveHexSms(smsIdVal, SmsID, smsCountVal, smsIndexVal)
+                        saveHexSms(smsIdVal, smsPdu, smsCountVal, smsIndexVal)
                         portData = ""
                         GD.smsOperat.DeleteReadSMS(port, portData)
                         portData = ""
                     End If
                 Next
 
-                Dim DTSMS As New DataTable, reader As OleDbDataReader
+                Dim reader As OleDbDataReader
                 strSql = "Select distinct ID from HexSms"
                 cmd = New OleDbCommand(strSql, GD.con)
                 reader = cmd.ExecuteReader
@@ -412,7 +412,7 @@ Public NotInheritable Class clsPublic
                                 tmpResultSMS = getSenderEn() & Chr(1) & msg.TP_SCTS.ToString & Chr(1)
                             End If
 
-                            If msg.tp_DCS = 8 Then
+                            If msg.TP_DCS = 8 Then
 
                                 tmpResultSMS += msg.DecodeUnicode(msg.TP_UD)
 
@@ -433,7 +433,7 @@ Public NotInheritable Class clsPublic
                                     If idx = 0 Then tmpResultSMS = getSenderEn() & Chr(1) & msg.TP_SCTS.ToString & Chr(1)
                                 End If
 
-                                If msg.tp_DCS = 8 Then
+                                If msg.TP_DCS = 8 Then
 
                                     tmpResultSMS += msg.DecodeUnicode(msg.TP_UD)
 
@@ -484,7 +484,6 @@ Public NotInheritable Class clsPublic
         End Sub
         Public Sub DeleteReadSMS(ByVal port As IO.Ports.SerialPort, ByVal portData As String)
             Dim deadline As Date
-            Dim count As Integer = 0
             Try
                 portData = ""
 

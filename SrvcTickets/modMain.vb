@@ -10,7 +10,7 @@ Imports MySql.Data.MySqlClient
 Imports System.Net
 
 Module modMain
-    Structure st
+    Structure GlobalData
         Public con As System.Data.OleDb.OleDbConnection
         Public DB As DB
         Public security As clsPublic.Security
@@ -43,7 +43,7 @@ Module modMain
         Public tcktPassword As String
         Public tcktUserName As String
     End Structure
-    Public GD As st
+    Public GD As GlobalData
 
     Friend Sub startup()
         GD.SPort = New System.IO.Ports.SerialPort
@@ -191,8 +191,6 @@ Module modMain
             End With
             chkSupportAT()
         Catch ex As Exception
-            If Err.Number = 5 Or Err.Number = 57 Then
-            End If
             GD.errors.ErrLogger(ex.Message, Erl, "modMain", "openPort", GD.SPort)
             GD.PortConnect = False
             chkSupportAT()
@@ -244,7 +242,6 @@ Module modMain
             openPort()
             If Not GD.SPort.IsOpen Then Exit Sub
             Dim strDB As String = ""
-            Dim dtMsg As New DataTable
             Dim intNO As Integer
             GD.smsOperat.ReadSMS(GD.SPort, strDB, intNO)
             Dim rr As OleDb.OleDbDataReader
@@ -263,8 +260,6 @@ Module modMain
             GD.DB.ExecuteNonQuery("Delete", "TxtSMS")
             rr.Close()
             rr = Nothing
-            dtMsg.Dispose()
-            dtMsg = Nothing
         Catch ex As Exception
             GD.errors.ErrLogger(ex.Message, Erl, "modMain", "tmrReadSMS", GD.SPort)
         End Try
@@ -417,7 +412,6 @@ Module modMain
         Try
             Dim bytes() As Byte = Nothing
             bytes = CType(val, Byte())
-            Dim ms As New MemoryStream(bytes, 0, bytes.Length)
             Dim str As String
             str = System.Text.Encoding.Default.GetString(bytes).Normalize
             Return str
@@ -545,7 +539,7 @@ Module modMain
                                     txtMsg &= " وعدد من سجل منهم في موقعنا " + registraion.ToString + " عميل"
                                     txtMsg &= " ورصيدك من العمولات هو " + BALANCE.ToString + " ريال "
                                     txtMsg &= "والمبالغ المحولة لك " + BONUSTOTAL.ToString + " ريال"
-                                    txtMsg &= " ورابط العمولات الخاص بك لتوزيعه على عملائك هو " + affLink.ToString + vbCrLf
+                                    txtMsg &= " ورابط العمولات الخاص بك لتوزيعه على عملائك هو " + affLink + vbCrLf
                                     txtMsg &= GD.EndSMS
                                     SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                                     GD.DB.ExecuteNonQuery("Update", "Inbox", "AutoSMS|ID", "-1|" + dt.Rows(i).Item("ID").ToString, "ID")
@@ -568,10 +562,10 @@ Module modMain
                                     rstError = strRst.Split(";")
                                     If rstError(0).ToUpper = "result=success".ToUpper Then
                                         Dim clientName As String = convertBloB(dt2.Rows(0).Item("firstname"))
-                                        txtMsg = " عزيزي العميل " & clientName & " تم فتح بطاقة دعم فني برقم " & rstError(2).Split("=")(1).ToString
+                                        txtMsg = " عزيزي العميل " & clientName & " تم فتح بطاقة دعم فني برقم " & rstError(2).Split("=")(1)
                                         txtMsg &= " ويمكنك متابعة طلبك عن طريق الرابط التالي " & GD.domain
-                                        txtMsg &= "/viewticket.php?tid=" & rstError(2).Split("=")(1).ToString
-                                        txtMsg &= "&c=" & rstError(3).Split("=")(1).ToString + vbCrLf
+                                        txtMsg &= "/viewticket.php?tid=" & rstError(2).Split("=")(1)
+                                        txtMsg &= "&c=" & rstError(3).Split("=")(1) + vbCrLf
                                         txtMsg &= GD.EndSMS
                                         SaveOutBox(dt.Rows(i).Item("MobileNo"), txtMsg, dt.Rows(i).Item("ID"))
                                         GD.DB.ExecuteNonQuery("Update", "Inbox", "AutoSMS|ID", "-1|" + dt.Rows(i).Item("ID").ToString, "ID")
@@ -606,7 +600,6 @@ Module modMain
             Dim objhttp As MSXML2.XMLHTTP40
             Dim strurl As String
             Dim strMethod As String, strSubject As String
-            Dim myHttpWebResponse As HttpWebResponse = Nothing
             Dim md5Hasher As New CMD5
             Dim tcktUserName As String = GD.tcktUserName
             Dim tcktPw As String = md5Hasher.MD5(GD.tcktPassword)
@@ -624,7 +617,7 @@ Module modMain
             strurl &= "&password=" & FormValue(tcktPw)
             strurl &= "&action=" & FormValue(strMethod)
             strurl &= "&clientid=" & FormValue(clientID)
-            strurl &= "&deptid=" & FormValue(deptNo.ToString)
+            strurl &= "&deptid=" & FormValue(deptNo)
             strurl &= "&subject=" & FormValue(strSubject)
             strurl &= "&message=" & FormValue(startSms & " " & sms)
             objhttp.send(strurl)
@@ -910,10 +903,10 @@ Module modMain
     Friend Sub GetDate(ByRef d As Integer, ByRef m As Integer, ByRef y As Integer)
         Try
             If Year(Now.Date) < 1900 Then
-                Dim hijriObject As New GregorianCalendar
-                d = hijriObject.GetDayOfMonth(Now)
-                m = hijriObject.GetMonth(Now)
-                y = hijriObject.GetYear(Now)
+                Dim gregorian As New GregorianCalendar
+                d = gregorian.GetDayOfMonth(Now)
+                m = gregorian.GetMonth(Now)
+                y = gregorian.GetYear(Now)
             Else
                 d = DateAndTime.Day(Now)
                 m = Month(Now)
@@ -927,10 +920,10 @@ Module modMain
     Friend Sub GetYeasterday(ByRef d As Integer, ByRef m As Integer, ByRef y As Integer)
         Try
             If Year(Now.Date) < 1900 Then
-                Dim hijriObject As New GregorianCalendar
-                d = hijriObject.GetDayOfMonth(Now.AddDays(-1))
-                m = hijriObject.GetMonth(Now.AddDays(-1))
-                y = hijriObject.GetYear(Now.AddDays(-1))
+                Dim gregorian As New GregorianCalendar
+                d = gregorian.GetDayOfMonth(Now.AddDays(-1))
+                m = gregorian.GetMonth(Now.AddDays(-1))
+                y = gregorian.GetYear(Now.AddDays(-1))
             Else
                 d = DateAndTime.Day(Now.AddDays(-1))
                 m = Month(Now.AddDays(-1))
