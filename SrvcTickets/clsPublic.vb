@@ -69,37 +69,20 @@ Public NotInheritable Class clsPublic
             'Receive: Error description, Error line and Module name
             'Return : Error log file
             '############################################################################################
-            Dim step_no As Integer = 1
             Try
-                step_no = 2
-
-
-                step_no = 3
                 Dim sw As New StreamWriter(Application.StartupPath & "\Error.txt", True)
-                step_no = 4
                 sw.WriteLine("Product: تذاكر SMS")
-                step_no = 5
                 sw.WriteLine("Date: " & Now.ToString)
-                step_no = 6
                 sw.WriteLine("Windows Edition: " + getWindwsName())
-                step_no = 7
                 sw.WriteLine("Error Description: " & errDesc)
-                step_no = 8
                 sw.WriteLine("Error Line: " & Errln.ToString)
-                step_no = 9
                 sw.WriteLine("Form Name: " & formName)
-                step_no = 10
                 sw.WriteLine("Module Name: " & ModuleName)
-                step_no = 11
                 sw.WriteLine(getGSMInformation(port))
-                step_no = 12
                 sw.WriteLine()
-                step_no = 13
                 sw.Close()
-                step_no = 14
 
             Catch
-                step_no = 15
 
             End Try
         End Sub
