@@ -43,41 +43,26 @@ Public NotInheritable Class clsPublic
                             ByVal ModuleName As String,
                             Optional ByVal port As System.IO.Ports.SerialPort = Nothing)
             Dim objStreamWriter As IO.StreamWriter
-            Dim i As Integer = 1
             Try
-                i = 2
-                i = 3
                 ' Append mode, so earlier entries are kept.
                 objStreamWriter = New IO.StreamWriter(Application.StartupPath & "\" & "Error.txt", True)
-                i = 4
                 objStreamWriter.WriteLine("Product: تذاكر SMS")
-                i = 5
                 objStreamWriter.WriteLine("Date: " & Now.ToString)
-                i = 6
                 objStreamWriter.WriteLine("Windows Edition: " + getWindwsName())
-                i = 7
                 objStreamWriter.WriteLine("Error Description: " & errDesc)
-                i = 8
                 objStreamWriter.WriteLine("Error Line: " & Errln.ToString)
-                i = 9
                 objStreamWriter.WriteLine("Form Name: " & formName)
-                i = 10
                 objStreamWriter.WriteLine("Module Name: " & ModuleName)
                 objStreamWriter.WriteLine("Product Key:" & GD.Key)
                 objStreamWriter.WriteLine("Sms UserName:" & GD.SmsUser)
-                i = 11
                 If port IsNot Nothing Then
                     ' This sends AT commands on the caller's port, so it should not be called
                     ' while another exchange on that port is still waiting for its reply.
                     objStreamWriter.WriteLine(getGSMInformation(port))
                 End If
-                i = 12
                 objStreamWriter.WriteLine()
-                i = 13
                 objStreamWriter.Close()
-                i = 14
             Catch ex As Exception
-                i = 15
             End Try
         End Sub
 
@@ -90,191 +75,117 @@ Public NotInheritable Class clsPublic
         ''' </summary>
         Private Function getGSMInformation(ByVal port As System.IO.Ports.SerialPort)
             Dim deadline As Date
-            Dim i As Integer = 1
             Try
-                i = 2
                 Dim result As String
                 Dim imei As String
                 Dim imsi As String
-                Dim manufactor As String
-                Dim verSion As String
+                Dim manufacturer As String
+                Dim softwareVersion As String
                 Dim model As String
                 Dim modemName As String
                 Dim networkInfo As String
-                i = 3
                 ' Only the output buffer is cleared. Bytes already received and not yet read
                 ' become part of this reply.
                 port.DiscardOutBuffer()
-                i = 4
                 port.WriteLine("AT+CGMI" & vbCrLf)
-                i = 5
                 Dim tempdata As String = ""
                 Dim td As String
-                i = 6
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 7
                     td = port.ReadExisting()
-                    i = 8
                     tempdata += td
-                    i = 9
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 10
                 End While
-                i = 11
                 ' Index 2 relies on command echo. With echo on, a reply such as
                 ' "AT+CGMI<CR><CR><LF>name<CR><LF><CR><LF>OK" splits on CR into the echo, an empty
                 ' piece and "<LF>name". Trim removes the LF when the result is built.
-                manufactor = tempdata.Split(vbCr)(2)
-                i = 12
+                manufacturer = tempdata.Split(vbCr)(2)
                 port.DiscardOutBuffer()
-                i = 13
                 port.WriteLine("AT+CGMR" & vbCrLf)
-                i = 14
                 tempdata = ""
-                i = 15
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 16
                     td = port.ReadExisting()
-                    i = 17
                     tempdata += td
-                    i = 18
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 19
                 End While
-                i = 20
-                verSion = tempdata.Split(vbCr)(2)
-                i = 21
+                softwareVersion = tempdata.Split(vbCr)(2)
                 port.DiscardOutBuffer()
-                i = 22
                 port.WriteLine("AT+CGMM" & vbCrLf)
-                i = 23
                 tempdata = ""
-                i = 24
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 25
                     td = port.ReadExisting()
-                    i = 26
                     tempdata += td
-                    i = 27
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 28
                 End While
-                i = 29
                 modemName = tempdata.Split(vbCr)(2)
-                i = 30
                 port.DiscardOutBuffer()
-                i = 31
                 port.WriteLine("AT+CGSN" & vbCrLf)
-                i = 32
                 tempdata = ""
-                i = 33
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 34
                     td = port.ReadExisting()
-                    i = 35
                     tempdata += td
-                    i = 36
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 37
                 End While
-                i = 38
                 imei = tempdata.Split(vbCr)(2)
-                i = 39
                 port.DiscardOutBuffer()
-                i = 40
                 port.WriteLine("AT+CIMI" & vbCrLf)
-                i = 41
                 tempdata = ""
-                i = 42
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 43
                     td = port.ReadExisting()
-                    i = 44
                     tempdata += td
-                    i = 45
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 46
                 End While
-                i = 47
                 imsi = tempdata.Split(vbCr)(2)
-                i = 48
                 port.DiscardOutBuffer()
-                i = 49
                 port.WriteLine("AT+COPS?" & vbCrLf)
-                i = 50
                 tempdata = ""
-                i = 51
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 52
                     td = port.ReadExisting()
-                    i = 53
                     tempdata += td
-                    i = 54
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 55
                 End While
-                i = 56
                 ' Takes the third comma field of the +COPS line. For +COPS: 0,0,"Name" that is
                 ' "Name" with its quotes. A reply with fewer fields, such as +COPS: 0, throws
                 ' here.
                 networkInfo = tempdata.Split(vbCr)(2).Split(",")(2)
-                i = 57
                 port.DiscardOutBuffer()
-                i = 58
                 port.WriteLine("ATI" & vbCrLf)
-                i = 59
                 tempdata = ""
-                i = 60
                 deadline = Now.AddSeconds(5)
                 While (Right(tempdata.Trim, 2) <> "OK") And Now < deadline
-                    i = 61
                     td = port.ReadExisting()
-                    i = 62
                     tempdata += td
-                    i = 63
                     If Right(tempdata.Trim, 5) = "ERROR" Then
                         Exit While
                     End If
-                    i = 64
                 End While
-                i = 65
                 model = tempdata.Split(vbCr)(2)
-                i = 66
-                result = "Name of manufacturer: " & manufactor.Trim & vbCrLf
-                i = 67
+                result = "Name of manufacturer: " & manufacturer.Trim & vbCrLf
                 result += "Model :" & model.Trim & vbCrLf
-                i = 68
-                result += "Version of the telephone software: " & verSion.Trim & vbCrLf
-                i = 69
+                result += "Version of the telephone software: " & softwareVersion.Trim & vbCrLf
                 result += "Name of telephone : " & modemName.Trim & vbCrLf
-                i = 70
                 result += "IMEI of the telephone: " & imei.Trim & vbCrLf
-                i = 71
                 result += "International Mobile Subscriber Identity(IMSI): " & imsi.Trim & vbCrLf
-                i = 72
                 result += "Network Info: " & networkInfo.Trim
-                i = 73
                 Return result
             Catch ex As Exception
-                i = 75
             End Try
 
         End Function
@@ -414,9 +325,6 @@ Public NotInheritable Class clsPublic
                 End While
                 i = 15
                 index = 0
-                i = 16
-                i = 17
-                i = 18
                 i = 19
                 Dim results = portData.Split(vbCrLf)
                 i = 20
@@ -431,10 +339,9 @@ Public NotInheritable Class clsPublic
                 For l As Integer = 2 To results.Length - 1
                     i = 24
                     If results(l).Contains("+") Or results(l).Trim = "" Or results(l).Trim = "OK" Then
-                        GoTo devent
+                        GoTo nextLine
 
                     End If
-                    i = 25
                     i = 26
                     Dim result = results(l).Trim
                     i = 27
@@ -444,9 +351,6 @@ Public NotInheritable Class clsPublic
                     Dim SmsId As String
                     Dim partCount As String
                     Dim SmsIndex As String
-                    i = 28
-                    i = 29
-                    i = 30
                     i = 31
                     Select Case msgType
                         Case SMSBase.SMSType.EMS_RECEIVED
@@ -477,7 +381,7 @@ Public NotInheritable Class clsPublic
                             SmsIndex = 1
                             i = 42
                         Case Else
-                            GoTo devent
+                            GoTo nextLine
                     End Select
                     i = 43
                     saveHexSms(SmsId, result, partCount, SmsIndex)
@@ -490,14 +394,13 @@ Public NotInheritable Class clsPublic
                     GD.SmsOperat.DeleteReadSMS(port, portData)
                     i = 46
                     portData = ""
-devent:
+nextLine:
                     i = 47
 
 
                 Next
 
                 i = 48
-                Dim dt As New DataTable
                 i = 49
                 ' Each distinct ID is one message. It is complete when its row count equals its
                 ' SmsCount, e.g. "03" gives Val 3 and needs three rows.
@@ -506,8 +409,6 @@ devent:
                 Dim CMD1 = New OleDb.OleDbCommand(SQL1, GD.Con)
                 i = 51
                 Dim DR = CMD1.ExecuteReader()
-                i = 52
-                i = 53
                 i = 54
                 While DR.Read()
                     i = 55
@@ -544,7 +445,7 @@ devent:
                             i = 67
                             ' DCS 8 is the GSM UCS2 alphabet. Any other coding is replaced by the
                             ' getSmsEn() text instead of being decoded.
-                            If SMS.tp_DCS = 8 Then
+                            If SMS.TP_DCS = 8 Then
                                 i = 68
 
                                 ResultSMS += SMS.DecodeUnicode(SMS.TP_UD)
@@ -581,7 +482,7 @@ devent:
 
                                 End If
                                 i = 81
-                                If SMS.tp_DCS = 8 Then
+                                If SMS.TP_DCS = 8 Then
                                     i = 82
 
                                     ResultSMS += SMS.DecodeUnicode(SMS.TP_UD)
@@ -642,10 +543,10 @@ devent:
         End Sub
         Private Sub saveResultSMS(ByVal i As Integer, ByVal result As String)
             If result <> "" Then
-                Dim time = result.Split(Chr(1))(0)
+                Dim sender = result.Split(Chr(1))(0)
                 Dim smsTime = result.Split(Chr(1))(1)
                 Dim smsText = result.Split(Chr(1))(2)
-                saveDTSMS(i, time, smsTime, smsText)
+                saveDTSMS(i, sender, smsTime, smsText)
             End If
         End Sub
         ''' <summary>
@@ -654,36 +555,22 @@ devent:
         ''' </summary>
         Public Sub DeleteReadSMS(ByVal port As System.IO.Ports.SerialPort, ByVal portData As String)
             Dim deadline As Date
-            Dim i As Integer = 1
-            Dim index As Integer = 0
-            i = 2
             Try
-                i = 3
                 portData = ""
-                i = 4
                 port.DiscardOutBuffer()
-                i = 5
                 port.DiscardInBuffer()
-                i = 6
                 port.WriteLine("AT+CMGD=1,2" & vbCrLf)
-                i = 7
                 Dim ss As String
                 deadline = Now.AddSeconds(5)
                 While Right(portData.Trim, 2) <> "OK" And Now < deadline
-                    i = 8
                     ss = port.ReadExisting
-                    i = 9
                     portData += ss
-                    i = 10
                     If Right(portData.Trim, 5) = "ERROR" Then
                         Exit Sub
                     End If
-                    i = 11
 
                 End While
-                i = 12
             Catch ex As Exception
-                i = 13
             End Try
         End Sub
     End Class
@@ -776,9 +663,9 @@ devent:
                             ByVal vals As String,
                             ByVal colPK As String)
 
-            Dim arrCol() As String = cols.Split(CType("|", Char))
+            Dim arrCol() As String = cols.Split("|"c)
             Dim arrVal() As String = vals.Split(New Char() {"|"c}, arrCol.Length)
-            Dim arrColPK() As String = colPK.Split(CType("|", Char))
+            Dim arrColPK() As String = colPK.Split("|"c)
             Dim sql As String
             Select Case operation
                 Case "Add"
@@ -854,19 +741,19 @@ devent:
                                ByVal readFirst As Boolean,
                                ByVal con As OleDb.OleDbConnection)
 
-            Dim arrColPK() As String = whereCols.Split(CType("|", Char))
-            Dim arrColPK1() As String = whereVals.Split(CType("|", Char))
+            Dim arrWhereCol() As String = whereCols.Split("|"c)
+            Dim arrWhereVal() As String = whereVals.Split("|"c)
             Dim sql = "Select * from " & tbl
-            If arrColPK(0) <> "" Then sql = sql & " where "
-            For i As Integer = 0 To arrColPK.Length - 1
-                If arrColPK(i) = "" Then Exit For
-                sql = sql & arrColPK(i) & "=@" & arrColPK(i)
-                If i < arrColPK.Length - 1 Then sql = sql & " and "
+            If arrWhereCol(0) <> "" Then sql = sql & " where "
+            For i As Integer = 0 To arrWhereCol.Length - 1
+                If arrWhereCol(i) = "" Then Exit For
+                sql = sql & arrWhereCol(i) & "=@" & arrWhereCol(i)
+                If i < arrWhereCol.Length - 1 Then sql = sql & " and "
             Next
             Dim cmd As New OleDb.OleDbCommand(sql, con)
-            For i As Integer = 0 To arrColPK.Length - 1
-                If arrColPK(i) = "" Then Exit For
-                cmd.Parameters.AddWithValue("@" & arrColPK(i), arrColPK1(i))
+            For i As Integer = 0 To arrWhereCol.Length - 1
+                If arrWhereCol(i) = "" Then Exit For
+                cmd.Parameters.AddWithValue("@" & arrWhereCol(i), arrWhereVal(i))
             Next
             Dim dr = cmd.ExecuteReader()
             If readFirst = True Then dr.Read()

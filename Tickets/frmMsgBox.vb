@@ -3,7 +3,7 @@ Public Class frmMsgBox
     ''' <summary>
     ''' tmrClose starts enabled at 10000 ms, so its first tick closes the box.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
+    Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
         Me.Close()
     End Sub
 

@@ -50,12 +50,12 @@ Public Class frmReport
     'Say we have a toolstrip here but doesn't have the button which you want to add
     Public Sub AddReportViewerButton()
         'Update Reportviewer Control
-        Dim tabControl() As Control = rptViewer.Controls.Find("toolStrip1", True)
+        Dim toolStrips() As Control = rptViewer.Controls.Find("toolStrip1", True)
         'Cast Conteol to Toolstrip
-        If tabControl IsNot Nothing AndAlso tabControl.Length > 0 Then
+        If toolStrips IsNot Nothing AndAlso toolStrips.Length > 0 Then
             ' Only the first control named toolStrip1 at any depth gets the button; none found
             ' adds nothing.
-            Dim tb As ToolStrip = DirectCast(tabControl(0),  _
+            Dim tb As ToolStrip = DirectCast(toolStrips(0),  _
             ToolStrip)
             'Create new Toolstriop button and set its properties
             Dim btn As ToolStripButton = New ToolStripButton()

@@ -11,7 +11,7 @@ Imports System
 Imports System.Management
 
 Module modMain
-    Structure struc
+    Structure GlobalData
 
         Dim Title As String
 
@@ -75,7 +75,7 @@ Module modMain
 
     End Structure
 
-    Friend GD As struc
+    Friend GD As GlobalData
 
 
     Sub main()
@@ -145,7 +145,7 @@ Module modMain
 
             If GD.IsReg Then
 
-                Shell(Application.StartupPath.ToString() & "\SupervisorTickets.exe", AppWinStyle.MinimizedFocus)
+                Shell(Application.StartupPath & "\SupervisorTickets.exe", AppWinStyle.MinimizedFocus)
             End If
 
             frmMain.ShowDialog()
@@ -306,21 +306,13 @@ Module modMain
     Friend Sub readSettings()
         Dim RD As OleDbDataReader
 
-        Dim i As Integer = 1
-
         Try
-            i = 2
 
             RD = GD.DB.ExecuteReader("Settings", "", "", True, GD.Con)
-            i = 3
 
             If RD.HasRows Then
 
-                i = 4
-
                 GD.SmsUser = RD("SmsUser")
-
-                i = 5
 
                 If Not IsDBNull(RD("SmsPass")) Then
 
@@ -329,56 +321,36 @@ Module modMain
                 End If
 
 
-                i = 6
-
                 If Not IsDBNull(RD("SmsSender")) Then
 
                     GD.SmsSender = RD("SmsSender")
 
                 End If
-                i = 7
 
                 If Not IsDBNull(RD("ReSendOutBox")) Then
-                    i = 8
 
                     GD.ReSendOutBox = RD("ReSendOutBox")
 
-                    i = 9
-
 
                 Else
-                    i = 10
                     GD.ReSendOutBox = 1
-                    i = 11
 
                 End If
 
-                i = 12
                 If Not IsDBNull(RD("Port")) Then
 
-                    i = 13
                     GD.Port = RD("Port")
-                    i = 14
                 Else
-                    i = 15
                     GD.Port = ""
-                    i = 16
                 End If
 
-                i = 17
-
                 If Not IsDBNull(RD("ReceiveSMS")) Then
-                    i = 18
 
                     GD.ReceiveSMS = RD("ReceiveSMS")
 
-                    i = 19
-
                 Else
-                    i = 20
 
                     GD.ReceiveSMS = 5
-                    i = 21
 
 
                 End If
@@ -437,44 +409,30 @@ Module modMain
 
                 End If
 
-                i = 49
             Else
                 GD.tcktUserName = ""
                 GD.tcktPassword = ""
 
-                i = 50
                 GD.SmsUser = "mobile"
-                i = 51
                 GD.SmsPass = "mobile"
-                i = 52
                 GD.SmsSender = "evtelor"
-                i = 53
 
                 GD.ReSendOutBox = 1
-                i = 54
                 GD.Port = "Com1"
-                i = 55
 
                 GD.ReceiveSMS = 5
                 GD.FieldNo = 0
                 GD.FieldChk = False
-                i = 56
 
             End If
-            i = 57
 
             RD.Close()
-            i = 58
 
             RD = Nothing
 
-            i = 59
         Catch ex As Exception
-            i = 60
             GD.Errors.ErrLogger(ex.Message, Erl, "modMain", "readSettings", Nothing)
-            i = 61
             ErrorMsgBox(ex.Message, GD.Title)
-            i = 62
 
 
         End Try
@@ -508,59 +466,44 @@ Module modMain
             p1.Kill()
 5:
         Next
-        Dim sc5 As ServiceController = New ServiceController("SrvcTickets")
+        Dim sc As ServiceController = New ServiceController("SrvcTickets")
 
-        If sc5.Status = ServiceControllerStatus.Running Then
+        If sc.Status = ServiceControllerStatus.Running Then
 
-            sc5.Stop()
+            sc.Stop()
 
         End If
 
     End Sub
     Friend Function UrlEncoding(ByVal str)
 
-        Dim i As Integer = 1
         Dim temp = ""
 
-
-        i = 2
 
         Dim iLen As Integer
         Dim iPos As Integer
         Dim result As Object
         Try
-            i = 3
             iLen = Len(str)
-            i = 4
 
-            i = 5
             For iPos = 1 To iLen
-                i = 6
                 temp = temp & " " & Asc(Mid(str, iPos, 1))
-                i = 7
             Next
 
-            i = 8
             result = temp
 
         Catch ex As Exception
-            i = 10
             MessageBox.Show(ex.ToString, GD.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            i = 11
         End Try
         UrlEncoding = result
 
     End Function
     Friend Function getClientMobile(ByVal phoneNumber As String) As DataTable
 
-        Dim i As Integer = 1
-
         Try
 
-            i = 2
             Dim rd As MySqlDataReader
             Dim sql As String
-            i = 4
             Dim dt As New DataTable
 
             If GD.FieldChk Then
@@ -571,13 +514,10 @@ Module modMain
 
 
                 If rd.HasRows Then
-                    i = 3
                     sql = "Select * from tblclients where id=" & rd("relid").ToString
                     rd.Close()
 
-                    i = 5
                     dt = GD.DB.FillMySqlDT(sql)
-                    i = 6
                     Return dt
                 Else
                     rd.Close()
@@ -599,13 +539,9 @@ Module modMain
     End Function
     Friend Function getClientUserID(ByVal userID As Integer) As DataTable
 
-        Dim i As Integer = 1
-
         Try
 
-            i = 2
             Dim sql As String
-            i = 4
             Dim dt As New DataTable
 
             If GD.FieldChk Then
@@ -615,9 +551,7 @@ Module modMain
                 sql = "Select * from tblclients where id=" & userID.ToString
             End If
 
-            i = 5
             dt = GD.DB.FillMySqlDT(sql)
-            i = 6
 
             Return dt
 
@@ -663,13 +597,10 @@ Module modMain
     End Function
     Friend Function convertBloB(ByVal value)
 
-        Dim reader As MemoryStream
         Dim readBuffer() As Byte = Nothing
 
         readBuffer = CType(value, Byte())
-        reader = New MemoryStream(readBuffer, 0, readBuffer.Length)
-        Dim kk As String = System.Text.Encoding.Default.GetString(readBuffer).Normalize()
-        Return kk
+        Return System.Text.Encoding.Default.GetString(readBuffer).Normalize()
 
     End Function
 
@@ -681,9 +612,9 @@ Module modMain
 
         Try
 
-            Dim ResponseStream As Net.WebResponse = CheckingConnection.GetResponse()
+            Dim response As Net.WebResponse = CheckingConnection.GetResponse()
 
-            ResponseStream.Close()
+            response.Close()
             CheckingConnection = Nothing
 
 
@@ -727,14 +658,13 @@ Module modMain
             reader = New StreamReader(response.GetResponseStream())
 
             ' Read the whole contents
-            Dim str21 As String = reader.ReadToEnd()
+            Dim result As String = reader.ReadToEnd()
             response.Close()
-            If str21 = "1020" Then
+            If result = "1020" Then
                 Exit Sub
             End If
 
-            Dim ss As String = str21
-            Dim s() As String = ss.Split("|")
+            Dim s() As String = result.Split("|")
             For i As Integer = 0 To s.Length - 1
                 cmbSmsSender.Items.Add(s(i))
             Next
@@ -753,7 +683,7 @@ Module modMain
     Public Sub getMsgChrCount(ByVal msg As String, ByRef msgCount As Integer, ByRef chrCount As Integer)
 
         Dim l As Integer = Len(msg)
-        Dim x As String
+        Dim x As Integer
 
         If TestForUnicode(msg) Then
 
@@ -775,7 +705,7 @@ Module modMain
         End If
 
         If l = 0 Then
-            msgCount = "0"
+            msgCount = 0
         Else
             msgCount = x
         End If
@@ -786,20 +716,20 @@ Module modMain
     End Sub
     Private Function TestForUnicode(ByVal vStr As String) As Boolean
 
-        Dim sEnString As String
+        Dim arabicLetters As String
 
         Dim phrase As String
         Dim i As Integer
 
         On Error GoTo L0
 
-        sEnString = "دجحخهعغفقثصضذطكمنتالبيسشظزوةىلارؤءئآلآألأإلإ"
+        arabicLetters = "دجحخهعغفقثصضذطكمنتالبيسشظزوةىلارؤءئآلآألأإلإ"
 
         For i = 1 To Len(vStr)
 
             phrase = Mid(vStr, i, 1)
 
-            If InStr(sEnString, phrase) Then
+            If InStr(arabicLetters, phrase) Then
                 TestForUnicode = True
                 Exit Function
 

@@ -96,7 +96,7 @@ Public Class ucProcedures
                     ' A customer with several unpaid invoices gets one message per run, for the
                     ' first of their invoices the query returns. Later invoices for the same
                     ' number are skipped here.
-                    If dtSentAll.Select("Mobile='" & MyMobNo.ToString() & "'").Length > 0 Then
+                    If dtSentAll.Select("Mobile='" & MyMobNo & "'").Length > 0 Then
                         GoTo 25
                     End If
                 Else
@@ -104,7 +104,7 @@ Public Class ucProcedures
                     If Not IsNumeric(MyMobNo) Then
                         GoTo 25
                     End If
-                    If dtSentAll.Select("Mobile='" & MyMobNo.ToString & "'").Length > 0 Then
+                    If dtSentAll.Select("Mobile='" & MyMobNo & "'").Length > 0 Then
                         GoTo 25
                     End If
                 End If

@@ -186,7 +186,7 @@ Public Class ucSent
     ''' <summary>
     ''' AddCols must run first because it creates dt, which refDGData and the timer fill.
     ''' </summary>
-    Private Sub ucOutBox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ucSent_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         AddCols()
         refDGData()
         cmbMsgDate1.Value = FormatDateTime(Now, DateFormat.ShortDate)
