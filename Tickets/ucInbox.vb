@@ -74,7 +74,8 @@ Public Class ucInbox
     Friend Sub refDGData()
 1:      Try
 
-2:          dt.Rows.Clear()
+2:          dg.EndEdit()
+            dt.Rows.Clear()
 
 3:          Dim Sql As String = getSql()
 

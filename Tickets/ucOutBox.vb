@@ -80,7 +80,8 @@ Public Class ucOutBox
     ''' </summary>
     Friend Sub refDGData()
 1:      Try
-2:          Dt.Rows.Clear()
+2:          dg.EndEdit()
+            Dt.Rows.Clear()
 3:          Dim sql As String = getSql()
 4:          sql += "  order by ID"
 5:          Dim cmd As OleDbCommand = New OleDbCommand(sql, GD.Con)

@@ -63,6 +63,7 @@ Public Class ucSent
         Try
 2:
             ' Reloading drops all ticks, because ColChk defaults to False.
+            dg.EndEdit()
             dt.Rows.Clear()
 
 3:

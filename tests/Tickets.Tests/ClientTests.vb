@@ -190,6 +190,34 @@ Public Class ClientTests
     End Sub
 
     <Fact>
+    Public Sub ListsGoOnAfterADeleteReloadsThem()
+        Dim inbox As New ucInbox, outBox As New ucOutBox, sent As New ucSent
+        DeleteAndClickOn(inbox, inbox.dg, inbox.btnDelete)
+        DeleteAndClickOn(outBox, outBox.dg, outBox.btnDelete)
+        DeleteAndClickOn(sent, sent.dg, sent.btnDelete)
+    End Sub
+
+    ' Clicks a row's text, ticks the last of three rows, deletes it, then clicks another row's text.
+    Private Shared Sub DeleteAndClickOn(ByVal screen As Control, ByVal dg As DataGridView, ByVal btnDelete As ToolStripButton)
+        For id = 1 To 3
+            Local("insert into " & TypeName(screen).Substring(2) & " (ID, MobileNo, Msg, MsgDate) values (@p0, @p1, 'm', @p2)", id, Mobile, Now.ToString("dd/MM/yyyy hh:mm:ss"))
+        Next
+        Host(screen)
+        Click(dg, 3, 0)
+        Click(dg, 0, 2)
+        Answer(DialogResult.Yes)
+        btnDelete.PerformClick()
+        Click(dg, 3, 1)
+        Assert.Equal({1, 2}, {dg.CurrentCell.RowIndex, dg.RowCount})
+    End Sub
+
+    Private Shared Sub Click(ByVal dg As DataGridView, ByVal col As Integer, ByVal row As Integer)
+        Dim cell = dg.GetCellDisplayRectangle(col, row, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
+        Run(dg, "OnMouseDown", e) : Run(dg, "OnMouseUp", e) : Run(dg, "OnMouseClick", e)
+    End Sub
+
+    <Fact>
     Public Sub ReplyIsQueuedWithItsWholeText()
         Dim f As New frmReply With {.Tag = Mobile}
         f.Show()
